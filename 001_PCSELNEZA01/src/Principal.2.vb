@@ -783,7 +783,7 @@ Partial Public Class Principal
     'btnSendData_Click
     '       Permite entrar tramas manualmente en la ventana txt data y enviarlo
     '------------------------------------------------------------------------------------------------
-    Private Sub btnSendData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnSendData_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSendData.Click
 
         Try
             ' Write(String) sends the typed characters through the port's Encoding, ASCII by
@@ -801,7 +801,7 @@ Partial Public Class Principal
     'btnPedirDatos_Click
     '       Inicializamos la Tabla donde almacenamos los datos.
     '------------------------------------------------------------------------------------------------
-    Private Sub btnPedirDatos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnPedirDatos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPedirDatos.Click
 
         ' The bar and the table are cleared here, but PaqueteActual is not. It is 0 only after a
         ' completed download, so after an interrupted one the first request asks for the packet
@@ -844,7 +844,7 @@ Partial Public Class Principal
     'btclearcnt_Click
     '       Pone el contador de buffer a cero.
     '------------------------------------------------------------------------------------------------
-    Private Sub btclearcnt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btclearcnt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btclearcnt.Click
         ' Only the counter is reset; txtCntDatos keeps its text until the next data frame.
         Variables.CntRxBuffer = 0
     End Sub

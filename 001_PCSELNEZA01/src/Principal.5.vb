@@ -18,17 +18,8 @@ Partial Public Class Principal
 
 	'Delegados para tratamiento datos entrantes
     '**********************************************************
-    Delegate Sub SetVSoftCallback(ByVal [text] As String)
-    Delegate Sub SetParametroCallback(ByVal idParametro As String, ByVal valorParametro As String)
-    Delegate Sub SetConfigLampCallback(ByVal Color1Lamp1 As Integer, ByVal Color2Lamp1 As Integer, ByVal configLamp1 As Integer, ByVal Color1Lamp2 As Integer, ByVal Color2Lamp2 As Integer, ByVal configLamp2 As Integer, ByVal Color1Lamp3 As Integer, ByVal Color2Lamp3 As Integer, ByVal configLamp3 As Integer, ByVal Color1Lamp4 As Integer, ByVal Color2Lamp4 As Integer, ByVal configLamp4 As Integer)
-    Delegate Sub SetTextCallback(ByVal [text] As String, ByVal [text2] As String)
-    Delegate Sub SetIDTrenCallback(ByVal [text] As String)
-    Delegate Sub SetProgressBarCallback(ByVal [max] As Integer)
-    Delegate Sub SetFechaCallback(ByVal [yeard] As String, ByVal [month] As String, ByVal [day] As String, ByVal [hour] As String, ByVal [minute] As String, ByVal [second] As String)
     Delegate Sub SetTimer2Callback()
-    Delegate Sub SetAlarmasCallback(ByVal [al1] As Byte, ByVal [al2] As Byte)
     Delegate Sub SetDataGrid2Callback()
-    Delegate Sub SetProbadorCallback(ByVal [text] As String, ByVal [text2] As String, ByVal [text3] As String, ByVal [text4] As String, ByVal [text5] As String, ByVal [text6] As String, ByVal [text7] As String, ByVal [text8] As String, ByVal [text9] As String, ByVal [text10] As String, ByVal [text11] As String, ByVal [text12] As String, ByVal [text13] As String)
     '**********************************************************
 
 
@@ -214,7 +205,7 @@ Partial Public Class Principal
         End If
 
     End Sub
-    Private Sub actualizargrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub actualizargrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles actualizargrid.Click
 
         Dim i As Integer
 
@@ -530,6 +521,7 @@ Partial Public Class Principal
     End Sub
 
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
+        Dim a As Integer
 
         ' Contador de poling
         '***********************************************

@@ -58,7 +58,7 @@ Public Module Variables
     Public GrosorSimboloGrafic As Integer = 5
     Public Logeado As Boolean
     Public Logeado2 As Boolean
-    Public LogeadoMype As Boolean
+    Public LogeadoMelnerix As Boolean
     Public Conectado As Boolean
     Public ModoProbador As Boolean
 End Module

@@ -199,7 +199,11 @@ Partial Class Principal
         Me.SerialPort1.BaudRate = 19200
         Me.SerialPort1.ReadBufferSize = 512
         Me.SerialPort1.ReadTimeout = 100
-        Me.SerialPort1.ReceivedBytesThreshold = 5
+        ' Mono no implementa este ajuste (NotImplementedException): allí se deja el de por defecto
+        Try
+            Me.SerialPort1.ReceivedBytesThreshold = 5
+        Catch ex As NotImplementedException
+        End Try
         Me.SerialPort1.WriteTimeout = 100
         '
         'Timer1
