@@ -13,12 +13,16 @@ Module Ejecutor
         Dim fin As New ManualResetEvent(False)
 
         Using ejecutor = AssemblyRunner.WithoutAppDomain(Reflection.Assembly.GetExecutingAssembly().Location)
+            ejecutor.OnTestStarting = Sub(i) Console.WriteLine("... " & i.TestDisplayName)
             ejecutor.OnTestPassed = Sub(i) Interlocked.Increment(pasados)
             ejecutor.OnTestFailed = Sub(i)
                                         Interlocked.Increment(fallados)
                                         Console.WriteLine("FALLA " & i.TestDisplayName & ": " & i.ExceptionMessage & vbLf & i.ExceptionStackTrace)
                                     End Sub
             ejecutor.OnExecutionComplete = Sub(i) fin.Set()
+            ' Con argumentos, solo los tests cuyo nombre contiene alguno
+            Dim nombres = Environment.GetCommandLineArgs().Skip(1).ToArray()
+            If nombres.Length > 0 Then ejecutor.TestCaseFilter = Function(t) nombres.Any(Function(n) t.DisplayName.Contains(n))
             ejecutor.Start(parallel:=False)
             fin.WaitOne()
             Do While ejecutor.Status <> AssemblyRunnerStatus.Idle

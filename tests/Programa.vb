@@ -39,7 +39,7 @@ Public Class Programa
     Public Sub Esperar(ByVal condicion As Func(Of Boolean), Optional ByVal segundos As Integer = 10)
         Dim limite As Date = Now.AddSeconds(segundos)
         Do Until Leer(condicion)
-            If Now > limite Then Throw New TimeoutException("No se cumple la condición esperada")
+            If Now > limite Then Throw New TimeoutException("No se cumple la condición esperada; " & Leer(Function() String.Join(" | ", Application.OpenForms.Cast(Of Form)().Select(Function(f) f.Text & ": " & If(f.MainMenuStrip Is Nothing, "", String.Join(" ", f.MainMenuStrip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text)))))))
             Thread.Sleep(50)
         Loop
     End Sub
@@ -64,6 +64,15 @@ Public Class Programa
         Esperar(Function() Not dialogo.Visible)
     End Sub
 
+    ''' <summary>La línea de órdenes de un proceso, para encontrar los que arranca el programa.</summary>
+    Public Shared Function LineaDeOrdenes(ByVal id As Integer) As String
+        Try
+            Return System.IO.File.ReadAllText("/proc/" & id & "/cmdline")
+        Catch ex As Exception
+            Return ""
+        End Try
+    End Function
+
     Private Shared Iterator Function Todos(ByVal padre As Control) As IEnumerable(Of Control)
         For Each hijo As Control In padre.Controls
             Yield hijo
@@ -73,8 +82,78 @@ Public Class Programa
         Next
     End Function
 
-    Public Sub Dispose() Implements IDisposable.Dispose
+    Public Overridable Sub Dispose() Implements IDisposable.Dispose
         En(Sub() Form.Close())
+    End Sub
+
+End Class
+
+''' <summary>
+''' El equipo simulado (stubs/Equipo) al otro lado de un par de pseudo-terminales hecho con socat;
+''' el programa ve su lado como /dev/ttyUSB9. Guarda lo que el equipo escribe en su salida.
+''' </summary>
+Public Class EquipoSimulado
+    Implements IDisposable
+
+    Public Const Puerto As String = "/dev/ttyUSB9"
+    Private Const Otro As String = "/tmp/equipo_tty"
+    Private ReadOnly Argumentos As String
+    Private ReadOnly Socat As Process
+    Private Equipo As Process
+    Private ReadOnly Lineas As New List(Of String)
+
+    Public Sub New(ByVal argumentos As String)
+        Me.Argumentos = argumentos
+        Socat = Process.Start(New ProcessStartInfo("socat", "pty,raw,echo=0,link=" & Puerto & " pty,raw,echo=0,link=" & Otro) With {.UseShellExecute = False, .RedirectStandardOutput = True, .RedirectStandardError = True})
+        Do Until System.IO.File.Exists(Puerto) AndAlso System.IO.File.Exists(Otro)
+            Thread.Sleep(50)
+        Loop
+        Arrancar()
+    End Sub
+
+    Private Sub Arrancar()
+        Dim inicio As New ProcessStartInfo("mono", System.IO.Path.Combine(Application.StartupPath, "Equipo.exe") & " --serie " & Otro & " " & Argumentos) With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Equipo = Process.Start(inicio)
+        AddHandler Equipo.OutputDataReceived, Sub(o, e)
+                                                  If e.Data IsNot Nothing Then SyncLock Lineas : Lineas.Add(e.Data) : End SyncLock
+                                              End Sub
+        Equipo.BeginOutputReadLine()
+        Dim limite As Date = Now.AddSeconds(20)
+        Do Until Salida().Any(Function(l) l.StartsWith("Equipo: "))
+            If Now > limite Then Throw New TimeoutException("El equipo simulado no arranca")
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+    ''' <summary>Lo que ha escrito el equipo hasta ahora.</summary>
+    Public Function Salida() As String()
+        SyncLock Lineas
+            Return Lineas.ToArray()
+        End SyncLock
+    End Function
+
+    ''' <summary>
+    ''' Tras cerrar el programa su puerto, lee lo que el equipo contestó después: en un
+    ''' pseudo-terminal se queda esperando y se juntaría con la respuesta de la próxima conexión.
+    ''' </summary>
+    Public Sub VaciarLinea()
+        Thread.Sleep(200)
+        Dim cat As Process = Process.Start(New ProcessStartInfo("timeout", "0.3 cat " & Puerto) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        cat.StandardOutput.ReadToEnd()
+        cat.WaitForExit()
+    End Sub
+
+    ''' <summary>Vuelve a arrancar el equipo con su estado inicial.</summary>
+    Public Sub Reiniciar()
+        Equipo.Kill()
+        Equipo.WaitForExit()
+        SyncLock Lineas : Lineas.Clear() : End SyncLock
+        Arrancar()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Equipo.Kill()
+        Socat.Kill()
     End Sub
 
 End Class

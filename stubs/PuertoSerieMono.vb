@@ -1,0 +1,49 @@
+' Stand-in del aviso DataReceived de SerialPort, que Mono nunca lanza. Con Mono, un hilo vigila el
+' puerto y, cuando han llegado bytes y la línea lleva ~30 ms callada, lanza el DataReceived del
+' propio puerto (por su OnDataReceived interno), así el manejador del programa recibe tramas
+' enteras. Además, con Mono InvokeRequired solo es cierto en controles que ya tienen ventana, y el
+' programa lo consulta en controles de paneles ocultos: al mostrarse el formulario se crean las
+' ventanas de todos sus controles, como si Windows las buscara en el formulario. Con otros
+' runtimes no hace nada.
+Imports System.IO.Ports
+Imports System.Reflection
+Imports System.Threading
+
+Public Module PuertoSerieMono
+
+    Public Sub Vigilar(ByVal puerto As SerialPort, ByVal formulario As System.Windows.Forms.Form)
+        If Type.GetType("Mono.Runtime") Is Nothing Then Return
+        AddHandler formulario.Shown, Sub() CrearVentanas(formulario)
+        Dim lanzar As MethodInfo = GetType(SerialPort).GetMethod("OnDataReceived", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(SerialDataReceivedEventArgs)}, Nothing)
+        Dim aviso As Object = GetType(SerialDataReceivedEventArgs).GetConstructor(BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(SerialData)}, Nothing).Invoke({SerialData.Chars})
+        Dim hilo As New Thread(Sub()
+                                   Dim anteriores As Integer = 0
+                                   Dim callado As Integer = 0
+                                   Do
+                                       Thread.Sleep(10)
+                                       Dim bytes As Integer = 0
+                                       Try
+                                           If puerto.IsOpen Then bytes = puerto.BytesToRead
+                                       Catch ex As Exception
+                                       End Try
+                                       callado = If(bytes = anteriores, callado + 10, 0)
+                                       anteriores = bytes
+                                       If bytes > 0 AndAlso callado >= 30 Then
+                                           lanzar.Invoke(puerto, {aviso})
+                                           anteriores = 0
+                                           callado = 0
+                                       End If
+                                   Loop
+                               End Sub)
+        hilo.IsBackground = True
+        hilo.Start()
+    End Sub
+
+    Private Sub CrearVentanas(ByVal control As System.Windows.Forms.Control)
+        For Each hijo As System.Windows.Forms.Control In control.Controls
+            Dim ventana As IntPtr = hijo.Handle
+            CrearVentanas(hijo)
+        Next
+    End Sub
+
+End Module
