@@ -52,7 +52,7 @@ Public Class Programa
         Form.BeginInvoke(accion)
         Dim dialogo As Form = Nothing
         Esperar(Function()
-                    dialogo = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot Form AndAlso f.Visible)
+                    dialogo = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f IsNot Form AndAlso f.Visible AndAlso f.GetType().Name <> "MessageBoxForm")
                     Return dialogo IsNot Nothing
                 End Function)
         En(Sub()
@@ -64,6 +64,27 @@ Public Class Programa
         Esperar(Function() Not dialogo.Visible)
     End Sub
 
+    ''' <summary>Espera a que se abra un mensaje (MessageBox) con ese texto y cierra los abiertos.</summary>
+    Public Sub EsperarMensaje(ByVal texto As String)
+        Dim limite As Date = Now.AddSeconds(10)
+        Do
+            Dim mensajes As Form() = {}
+            Try
+                mensajes = Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.IsHandleCreated).ToArray()
+            Catch ex As InvalidOperationException
+            End Try
+            Dim textos = mensajes.Select(Function(f) CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))).ToArray()
+            If textos.Contains(texto) Then
+                For Each mensaje In mensajes
+                    mensaje.Invoke(Sub() mensaje.Close())
+                Next
+                Return
+            End If
+            If Now > limite Then Throw New TimeoutException("No aparece el mensaje '" & texto & "'; hay: " & String.Join(" | ", textos))
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
     ''' <summary>La línea de órdenes de un proceso, para encontrar los que arranca el programa.</summary>
     Public Shared Function LineaDeOrdenes(ByVal id As Integer) As String
         Try
@@ -72,6 +93,15 @@ Public Class Programa
             Return ""
         End Try
     End Function
+
+    ''' <summary>Contesta al diálogo de color que abre la acción con su botón de aceptar.</summary>
+    Public Sub ConDialogoColor(ByVal accion As Action, ByVal dialogo As ColorDialog)
+        Dim aceptar = CType(GetType(ColorDialog).GetField("okButton", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialogo), Button)
+        Form.BeginInvoke(accion)
+        Esperar(Function() aceptar.Visible)
+        En(Sub() aceptar.PerformClick())
+        Esperar(Function() Not aceptar.Visible)
+    End Sub
 
     Private Shared Iterator Function Todos(ByVal padre As Control) As IEnumerable(Of Control)
         For Each hijo As Control In padre.Controls
@@ -141,6 +171,24 @@ Public Class EquipoSimulado
         Dim cat As Process = Process.Start(New ProcessStartInfo("timeout", "0.3 cat " & Puerto) With {.UseShellExecute = False, .RedirectStandardOutput = True})
         cat.StandardOutput.ReadToEnd()
         cat.WaitForExit()
+    End Sub
+
+    ''' <summary>Cuántas veces ha recibido el equipo, por esa línea, una trama que empieza así.</summary>
+    Public Function Recibidas(ByVal inicio As String, Optional ByVal linea As String = "serie") As Integer
+        Return Salida().Count(Function(l) l.StartsWith(linea & " recibe: " & inicio))
+    End Function
+
+    ''' <summary>
+    ''' Espera a que el equipo reciba la trama y a que el programa lea su respuesta, antes de otra
+    ''' petición (dos respuestas leídas juntas no se reconocen).
+    ''' </summary>
+    Public Sub EsperarRespuesta(ByVal inicio As String, Optional ByVal veces As Integer = 1, Optional ByVal linea As String = "serie")
+        Dim limite As Date = Now.AddSeconds(10)
+        Do Until Recibidas(inicio, linea) >= veces
+            If Now > limite Then Throw New TimeoutException("El equipo no recibe " & inicio)
+            Thread.Sleep(50)
+        Loop
+        Thread.Sleep(200)
     End Sub
 
     ''' <summary>Vuelve a arrancar el equipo con su estado inicial.</summary>

@@ -43,29 +43,15 @@ Public Class ProgramaPC
 
     ''' <summary>Pide los registros con la acción y espera a que la descarga de esos paquetes acabe.</summary>
     Public Sub Descargar(ByVal pedir As Action, ByVal paquetes As Integer)
-        Dim antes As Integer = Recibidas("AA 00 07 01")
+        Dim antes As Integer = Equipo.Recibidas("AA 00 07 01")
         ' Si la tabla se vacía estando enlazada, el DataGridView de Mono deja en ella una fila
         ' nueva pendiente, que luego se exporta en blanco: se desenlaza antes, y la descarga la
         ' vuelve a enlazar al acabar
         En(Sub() P.DataGrid2.DataSource = Nothing)
         En(pedir)
-        EsperarRespuesta("AA 00 07 01", antes + paquetes)
+        Equipo.EsperarRespuesta("AA 00 07 01", antes + paquetes)
         Esperar(Function() Variables.PaqueteActual = 0 AndAlso P.DataGrid2.DataSource Is Variables.MiTablaTemp2)
     End Sub
-
-    ''' <summary>
-    ''' Espera a que el equipo reciba la trama y a que el programa lea su respuesta, antes de otra
-    ''' petición (dos respuestas leídas juntas no se reconocen).
-    ''' </summary>
-    Public Sub EsperarRespuesta(ByVal inicio As String, Optional ByVal veces As Integer = 1)
-        Esperar(Function() Recibidas(inicio) >= veces)
-        Thread.Sleep(200)
-    End Sub
-
-    ''' <summary>Cuántas veces ha recibido el equipo una trama que empieza así.</summary>
-    Public Function Recibidas(ByVal inicio As String) As Integer
-        Return Equipo.Salida().Count(Function(l) l.StartsWith("serie recibe: " & inicio))
-    End Function
 
     Public Overrides Sub Dispose()
         MyBase.Dispose()

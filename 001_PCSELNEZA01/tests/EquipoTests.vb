@@ -24,7 +24,7 @@ Public Class EquipoTests
             Prog.En(Sub() Prog.P.Timer2.Interval = 1000)
             Threading.Thread.Sleep(3500)
             Prog.En(Sub() Assert.True(Prog.P.SerialPort1.IsOpen))
-            Assert.True(Prog.Recibidas("AA 00 05 11") >= 2)
+            Assert.True(Prog.Equipo.Recibidas("AA 00 05 11") >= 2)
         Finally
             Prog.Desconectar()
         End Try
@@ -50,7 +50,7 @@ Public Class EquipoTests
                         ' Cada campo con su valor más alto
                         Assert.Equal("31/12/2031|23:59:59.9|11|ByPass activado|Blanco", Fila(tabla, 44))
                     End Sub)
-            Assert.Equal(1, Prog.Recibidas("AA 00 07 01 00 01"))
+            Assert.Equal(1, Prog.Equipo.Recibidas("AA 00 07 01 00 01"))
         Finally
             Prog.Desconectar()
         End Try
@@ -82,14 +82,14 @@ Public Class EquipoTests
         Prog.Conectar()
         Try
             Prog.En(Sub() Prog.P.BorrarDatosSelnezaMenu.PerformClick())
-            Prog.EsperarRespuesta("AA 00 06 02")
+            Prog.Equipo.EsperarRespuesta("AA 00 06 02")
             Prog.Descargar(Sub() Prog.P.PedirDatosSelnezaMenu.PerformClick(), 1)
             Prog.En(Sub() Assert.Equal(0, Variables.MiTablaTemp2.Rows.Count))
             Prog.En(Sub()
                         Prog.P.ConfigurarParametrosMenu.PerformClick()
                         Prog.P.btBorrarEEPROM.PerformClick()
                     End Sub)
-            Prog.Esperar(Function() Prog.Recibidas("AA 00 05 02") = 1)
+            Prog.Esperar(Function() Prog.Equipo.Recibidas("AA 00 05 02") = 1)
         Finally
             Prog.Desconectar()
             Prog.Equipo.Reiniciar()
@@ -131,7 +131,7 @@ Public Class EquipoTests
                         Prog.P.txtValorParametro.Text = "1000"
                         Prog.P.btModificarParametro.PerformClick()
                     End Sub)
-            Prog.EsperarRespuesta("AA 00 08 08 03 03 E8")
+            Prog.Equipo.EsperarRespuesta("AA 00 08 08 03 03 E8")
             Prog.En(Sub()
                         Prog.P.txtValorParametro.Text = ""
                         Prog.P.btPedirParametro.PerformClick()
@@ -157,7 +157,7 @@ Public Class EquipoTests
                         Prog.P.ComboBoxConfigLamp4.SelectedIndex = 3
                         Prog.P.BtModificarConfLamp.PerformClick()
                     End Sub)
-            Prog.EsperarRespuesta("AA 00 11 0A 02")
+            Prog.Equipo.EsperarRespuesta("AA 00 11 0A 02")
             Prog.En(Sub()
                         Prog.P.ComboBoxColor1Lamp1.SelectedIndex = 0
                         Prog.P.ComboBoxConfigLamp4.SelectedIndex = 0
@@ -225,13 +225,13 @@ Public Class EquipoTests
             Prog.En(Sub() Prog.P.Timer2.Interval = 1000)
             Prog.En(Sub() Assert.Equal("1 0 1 0 0 1 0 1 0 1 7 8", String.Join(" ", Prog.P.txtP1NO.Text, Prog.P.txtP2NO.Text, Prog.P.txtP3NO.Text, Prog.P.txtP4NO.Text, Prog.P.txtP1NC.Text, Prog.P.txtP2NC.Text, Prog.P.txtP3NC.Text, Prog.P.txtP4NC.Text, Prog.P.txtBYPASS.Text, Prog.P.txtRELE.Text, Prog.P.txtEEPROM1.Text, Prog.P.txtEEPROM2.Text)))
             ' Timer2 repite la petición en cada tic mientras dura el modo probador
-            Prog.Esperar(Function() Prog.Recibidas("AA 00 05 0D") >= 3)
+            Prog.Esperar(Function() Prog.Equipo.Recibidas("AA 00 05 0D") >= 3)
             Prog.En(Sub() Prog.P.Button1.PerformClick())
             Prog.En(Sub()
                         Assert.False(Variables.ModoProbador)
                         Assert.Equal("", Prog.P.txtEEPROM3.Text)
                     End Sub)
-            Prog.Esperar(Function() Prog.Recibidas("AA 00 05 0E") = 1)
+            Prog.Esperar(Function() Prog.Equipo.Recibidas("AA 00 05 0E") = 1)
         Finally
             Prog.Desconectar()
         End Try

@@ -47,7 +47,6 @@ Module Equipo
             i += 1
         Loop
         Id = Id.PadRight(16).Substring(0, 16)
-        Console.WriteLine("Equipo: " & Registros.Count & " registros, ID '" & Id & "'")
 
         If serie IsNot Nothing Then
             ' Lectura y escritura por separado: un FileStream de Mono de lectura y escritura sobre
@@ -69,6 +68,7 @@ Module Equipo
         Dim servidor As New TcpListener(IPAddress.Loopback, puerto)
         servidor.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         servidor.Start()
+        Console.WriteLine("Equipo: " & Registros.Count & " registros, ID '" & Id & "'")
         Do
             Dim cliente As TcpClient = servidor.AcceptTcpClient()
             Dim hilo As New Thread(Sub() Atender(cliente.GetStream(), cliente.GetStream(), "tcp"))
