@@ -1,4 +1,3 @@
-Imports System.Threading
 Imports PC_SELNEZA01
 
 ''' <summary>El programa arrancado una vez para todos los tests (el estado de Variables es global).</summary>

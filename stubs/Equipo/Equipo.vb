@@ -3,7 +3,7 @@
 ' TCP en 127.0.0.1:55000, y guarda lo que se le envía. Su estado inicial lo da el usuario: los
 ' registros de un fichero de texto y las opciones de la línea de órdenes.
 '
-'   mono Equipo.exe [--serie RUTA] [--puerto N] [--id TEXTO] [--version TEXTO]
+'   mono Equipo.exe [--serie RUTA] [--id TEXTO] [--version TEXTO]
 '                   [--alarmas A1,A2] [--probador L1,...,L13] REGISTROS.txt
 '
 ' Peticiones: AA 00 LEN CMD datos... CHK. Respuestas: 55 00 LEN (CMD Or 80) datos... CHK, con CHK
@@ -30,14 +30,12 @@ Module Equipo
     Private Desfase As TimeSpan = TimeSpan.Zero
     Private ReadOnly Cerrojo As New Object
 
-    Function Main(ByVal args As String()) As Integer
+    Sub Main(ByVal args As String())
         Dim serie As String = Nothing
-        Dim puerto As Integer = 55000
         Dim i As Integer = 0
         Do While i < args.Length
             Select Case args(i)
                 Case "--serie" : i += 1 : serie = args(i)
-                Case "--puerto" : i += 1 : puerto = CInt(args(i))
                 Case "--id" : i += 1 : Id = args(i)
                 Case "--version" : i += 1 : Version = args(i)
                 Case "--alarmas" : i += 1 : Dim a = args(i).Split(","c) : Alarma1 = CByte(a(0)) : Alarma2 = CByte(a(1))
@@ -65,7 +63,7 @@ Module Equipo
             hilo.Start()
         End If
 
-        Dim servidor As New TcpListener(IPAddress.Loopback, puerto)
+        Dim servidor As New TcpListener(IPAddress.Loopback, 55000)
         servidor.Server.SetSocketOption(SocketOptionLevel.Socket, SocketOptionName.ReuseAddress, True)
         servidor.Start()
         Console.WriteLine("Equipo: " & Registros.Count & " registros, ID '" & Id & "'")
@@ -75,7 +73,7 @@ Module Equipo
             hilo.IsBackground = True
             hilo.Start()
         Loop
-    End Function
+    End Sub
 
     Private Sub LeerRegistros(ByVal ruta As String)
         For Each linea In File.ReadAllLines(ruta)
