@@ -3,8 +3,9 @@
 ' propio puerto (por su OnDataReceived interno), así el manejador del programa recibe tramas
 ' enteras. Además, con Mono InvokeRequired solo es cierto en controles que ya tienen ventana, y el
 ' programa lo consulta en controles de paneles ocultos: al mostrarse el formulario se crean las
-' ventanas de todos sus controles, como si Windows las buscara en el formulario. Con otros
-' runtimes no hace nada.
+' ventanas de todos sus controles, como si Windows las buscara en el formulario, y se vuelven a
+' crear las que se crearon antes que la de su padre (la del gráfico ZedGraph), que Mono deja fuera
+' de él. Con otros runtimes no hace nada.
 Imports System.IO.Ports
 Imports System.Reflection
 Imports System.Threading
@@ -13,7 +14,18 @@ Public Module PuertoSerieMono
 
     Public Sub Vigilar(ByVal puerto As SerialPort, ByVal formulario As System.Windows.Forms.Form)
         If Type.GetType("Mono.Runtime") Is Nothing Then Return
-        AddHandler formulario.Shown, Sub() CrearVentanas(formulario)
+        ' Con Mono, la ventana de un control creada antes que la de su padre (la de ZedGraph, al
+        ' darle tamaño en InitializeComponent) se queda fuera de él, sin verse: al mostrarse el
+        ' formulario se vuelve a crear, ya dentro de su padre
+        Dim creadasAntes As New List(Of System.Windows.Forms.Control)
+        BuscarCreadas(formulario, creadasAntes)
+        Dim recrear As MethodInfo = GetType(System.Windows.Forms.Control).GetMethod("RecreateHandle", BindingFlags.NonPublic Or BindingFlags.Instance)
+        AddHandler formulario.Shown, Sub()
+                                         For Each control In creadasAntes
+                                             recrear.Invoke(control, Nothing)
+                                         Next
+                                         CrearVentanas(formulario)
+                                     End Sub
         Dim lanzar As MethodInfo = GetType(SerialPort).GetMethod("OnDataReceived", BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(SerialDataReceivedEventArgs)}, Nothing)
         Dim aviso As Object = GetType(SerialDataReceivedEventArgs).GetConstructor(BindingFlags.NonPublic Or BindingFlags.Instance, Nothing, {GetType(SerialData)}, Nothing).Invoke({SerialData.Chars})
         Dim hilo As New Thread(Sub()
@@ -37,6 +49,13 @@ Public Module PuertoSerieMono
                                End Sub)
         hilo.IsBackground = True
         hilo.Start()
+    End Sub
+
+    Private Sub BuscarCreadas(ByVal control As System.Windows.Forms.Control, ByVal creadas As List(Of System.Windows.Forms.Control))
+        For Each hijo As System.Windows.Forms.Control In control.Controls
+            If hijo.IsHandleCreated And Not control.IsHandleCreated Then creadas.Add(hijo)
+            BuscarCreadas(hijo, creadas)
+        Next
     End Sub
 
     Private Sub CrearVentanas(ByVal control As System.Windows.Forms.Control)

@@ -94,6 +94,25 @@ Public Class Programa
         End Try
     End Function
 
+    ''' <summary>
+    ''' Cuántos colores se ven en la pantalla donde el control está dentro de su padre (en un
+    ''' panel vacío, uno solo), mirando un píxel de cada dos.
+    ''' </summary>
+    Public Function ColoresEnPantalla(ByVal control As Control) As Integer
+        Dim zona As Rectangle = Leer(Function() control.Parent.RectangleToScreen(control.Bounds))
+        zona.Intersect(Screen.PrimaryScreen.Bounds)
+        Using imagen As New Bitmap(zona.Width, zona.Height), g As Graphics = Graphics.FromImage(imagen)
+            g.CopyFromScreen(zona.Location, Point.Empty, zona.Size)
+            Dim colores As New HashSet(Of Integer)
+            For x As Integer = 0 To zona.Width - 1 Step 2
+                For y As Integer = 0 To zona.Height - 1 Step 2
+                    colores.Add(imagen.GetPixel(x, y).ToArgb())
+                Next
+            Next
+            Return colores.Count
+        End Using
+    End Function
+
     ''' <summary>Contesta al diálogo de color que abre la acción con su botón de aceptar.</summary>
     Public Sub ConDialogoColor(ByVal accion As Action, ByVal dialogo As ColorDialog)
         Dim aceptar = CType(GetType(ColorDialog).GetField("okButton", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(dialogo), Button)

@@ -52,12 +52,16 @@ Public Class ArchivoTests
                     Assert.Equal({3.0, 4.0, 4.0, 3.0}, Enumerable.Range(0, p1.Points.Count).Select(Function(i) p1.Points(i).Y).ToArray())
                     Assert.Equal(2, curvas("Rele").Points.Count)
                     Assert.Equal(2, curvas("Pulsador3").Points.Count)
-
+                End Sub)
+        ' El gráfico se ve en su panel, no solo en sus curvas
+        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico) > 1)
+        Prog.En(Sub()
                     ' El botón del gráfico circular es local de InitializeComponent
                     CType(Prog.P.Panel1.Controls("btGenerarGraficoCrDrc"), Button).PerformClick()
                     Dim tartas = Prog.P.Grafico.GraphPane.CurveList.OfType(Of PieItem)().Select(Function(c) c.Label.Text).ToArray()
                     Assert.Equal({"Pulsador 1 1/2", "Pulsador 2 0/2", "Pulsador 3 1/2", "Pulsador 4 0/2", "Pulsador 5 0/2"}, tartas)
                 End Sub)
+        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico) > 1)
     End Sub
 
     <Fact>

@@ -286,6 +286,9 @@ Public Class EquipoTests
                     ' Entrada 1 en los registros 0, 5, 10, ... (valor 0, 1, 0, ...): 9 escalones
                     Assert.Equal(18, p1.Points.Count)
                     Assert.Equal({4.0, 3.0, 3.0, 4.0}, Enumerable.Range(0, 4).Select(Function(i) p1.Points(i).Y).ToArray())
+                End Sub)
+        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico) > 1)
+        Prog.En(Sub()
                     ' El grosor de línea vuelve a dibujar el gráfico que se ve
                     Prog.P.cbGrosorLineaGraph.SelectedIndex = 4
                     Assert.Equal(2.0F, CType(Prog.P.Grafico.GraphPane.CurveList("Pulsador1"), LineItem).Line.Width)
@@ -300,14 +303,26 @@ Public Class EquipoTests
                     ' Pulsaciones (valor 1) de las entradas 1 a 4 en los 45 registros
                     Assert.Equal({"Pulsador 1 4/16", "Pulsador 2 4/16", "Pulsador 3 4/16", "Pulsador 4 4/16", "Pulsador 5 0/16"}, tartas)
                 End Sub)
+        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico) > 1)
     End Sub
 
     <Fact>
     Public Sub MenuContextualDelGraficoEnEspanol()
         Prog.En(Sub()
-                    ' ZedGraph rellena su menú al abrirlo y después llama a MyContextMenuBuilder
-                    GetType(ZedGraphControl).GetMethod("contextMenuStrip1_Opening", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Prog.P.Grafico, {Prog.P.Grafico.ContextMenuStrip, New ComponentModel.CancelEventArgs()})
-                    Assert.Equal({"Copiar", "Salvar Imagen Como...", "Configurar Pagina", "Imprimir", "Deshacer Zoom", "Vista Origen", "Scala por defecto"}, Prog.P.Grafico.ContextMenuStrip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
+                    Prog.P.GraficoMenu.PerformClick()
+                    Prog.P.btGenerarGraficoLnIzq.PerformClick()
+                End Sub)
+        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico) > 1)
+        ' Se abre sobre el centro del gráfico, como con el botón derecho: ZedGraph rellena su menú
+        ' al abrirlo y después llama a MyContextMenuBuilder
+        Dim menu As ContextMenuStrip = Prog.P.Grafico.ContextMenuStrip
+        Dim zona As Rectangle = Prog.Leer(Function() Prog.P.PanelGrafico.RectangleToScreen(Prog.P.Grafico.Bounds))
+        Prog.En(Sub() menu.Show(Prog.P.Grafico, New Point(Prog.P.Grafico.Width \ 2, Prog.P.Grafico.Height \ 2)))
+        Prog.Esperar(Function() menu.Visible)
+        Prog.En(Sub()
+                    Assert.Equal(New Point(zona.X + zona.Width \ 2, zona.Y + zona.Height \ 2), menu.Bounds.Location)
+                    Assert.Equal({"Copiar", "Salvar Imagen Como...", "Configurar Pagina", "Imprimir", "Deshacer Zoom", "Vista Origen", "Scala por defecto"}, menu.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Text))
+                    menu.Close()
                 End Sub)
     End Sub
 
