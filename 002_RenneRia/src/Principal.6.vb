@@ -67,6 +67,7 @@ Partial Public Class Principal
             If PaqueteRecivido = 0 Then
                 SetProgressBar(PaquetesTotales)
             End If
+            SetText(String.Join(" ", mBuffer.Take(longitud)) & vbCrLf, CntRxBuffer)
             ' Requests continue while the received number is below the total, so the last packet
             ' fetched is the one numbered equal to the total.
             If (PaqueteRecivido < PaquetesTotales) Then

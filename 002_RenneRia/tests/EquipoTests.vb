@@ -64,8 +64,13 @@ Public Class EquipoTests
     Public Sub PedirDatosDescargaLosPaquetes(enlace As String)
         Prog.Conectar(enlace)
         Try
+            Dim antes As Double = Variables.CntRxBuffer
             Descargar(enlace, 2)
             Prog.En(Sub()
+                        ' La barra avanza con cada paquete y el contador suma los 245 bytes de datos de cada trama
+                        Assert.Equal(1, Prog.P.ProgressBar1.Maximum)
+                        Assert.Equal(1, Prog.P.ProgressBar1.Value)
+                        Assert.Equal(CStr(antes + 490), Prog.P.txtCntDatos.Text)
                         Dim tabla = CType(Prog.P.DataGrid2.DataSource, DataTable)
                         Assert.Equal(45, tabla.Rows.Count)
                         Assert.Equal("15/03/2024|08:00:00.0|2|Entrada 1 desactivada", Fila(tabla, 0))
