@@ -260,8 +260,7 @@ Public Class EquipoTests
     <Fact>
     Public Sub ActualizarFirmwareArrancaElCargador()
         Prog.Conectar()
-        ' Manda 0B y desconecta en seguida (DiscardOutBuffer puede llevarse la trama antes de
-        ' que salga), para dejar el puerto al cargador
+        ' Manda 0B y desconecta en seguida, para dejar el puerto al cargador
         Prog.En(Sub() Prog.P.ActualizarFirmwareMenu.PerformClick())
         Prog.En(Sub() Assert.Equal("Desconectado", Prog.P.EstadoMenu.Text))
         Dim cargador As Process = Nothing
@@ -270,6 +269,7 @@ Public Class EquipoTests
                          Return cargador IsNot Nothing
                      End Function)
         cargador.Kill()
+        Prog.Esperar(Function() Prog.Equipo.Recibidas("AA 00 05 0B") = 1)
         Prog.Equipo.VaciarLinea()
     End Sub
 

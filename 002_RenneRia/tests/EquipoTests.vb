@@ -273,6 +273,7 @@ Public Class EquipoTests
                          Return cargador IsNot Nothing
                      End Function)
         cargador.Kill()
+        Prog.Esperar(Function() Prog.Equipo.Recibidas("AA 00 05 0B") = 1)
         Prog.Equipo.VaciarLinea()
     End Sub
 

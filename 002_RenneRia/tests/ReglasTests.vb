@@ -57,6 +57,9 @@ Public Class ReglasTests
         Dim cerrada As New Threading.ManualResetEvent(False)
         AddHandler cliente.DatosRecibidos, Sub(datos) tramas.Enqueue(datos)
         AddHandler cliente.ConexionTerminada, Sub() cerrada.Set()
+        ' Sin el contexto de xunit, que reparte los avisos por el pool de hilos sin orden: llegan
+        ' en orden desde el hilo de lectura, como en el hilo del formulario
+        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
         cliente.IPDelHost = "127.0.0.1"
         cliente.PuertoDelHost = CType(servidor.LocalEndpoint, IPEndPoint).Port.ToString()
         cliente.Conectar()
