@@ -85,8 +85,18 @@ Public Class Programa
         Loop
     End Sub
 
+    ''' <summary>Espera a un proceso arrancado por el programa cuya línea de órdenes contenga esos textos.</summary>
+    Public Function EsperarProceso(ParamArray textos As String()) As Process
+        Dim proceso As Process = Nothing
+        Esperar(Function()
+                    proceso = Process.GetProcesses().FirstOrDefault(Function(p) textos.All(Function(t) LineaDeOrdenes(p.Id).Contains(t)))
+                    Return proceso IsNot Nothing
+                End Function)
+        Return proceso
+    End Function
+
     ''' <summary>La línea de órdenes de un proceso, para encontrar los que arranca el programa.</summary>
-    Public Shared Function LineaDeOrdenes(ByVal id As Integer) As String
+    Private Shared Function LineaDeOrdenes(ByVal id As Integer) As String
         Try
             Return System.IO.File.ReadAllText("/proc/" & id & "/cmdline")
         Catch ex As Exception

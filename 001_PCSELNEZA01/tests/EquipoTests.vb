@@ -263,12 +263,7 @@ Public Class EquipoTests
         ' Manda 0B y desconecta en seguida, para dejar el puerto al cargador
         Prog.En(Sub() Prog.P.ActualizarFirmwareMenu.PerformClick())
         Prog.En(Sub() Assert.Equal("Desconectado", Prog.P.EstadoMenu.Text))
-        Dim cargador As Process = Nothing
-        Prog.Esperar(Function()
-                         cargador = Process.GetProcesses().FirstOrDefault(Function(p) Programa.LineaDeOrdenes(p.Id).Contains("SelnezaBootloader.exe"))
-                         Return cargador IsNot Nothing
-                     End Function)
-        cargador.Kill()
+        Prog.EsperarProceso("SelnezaBootloader.exe").Kill()
         Prog.Esperar(Function() Prog.Equipo.Recibidas("AA 00 05 0B") = 1)
         Prog.Equipo.VaciarLinea()
     End Sub

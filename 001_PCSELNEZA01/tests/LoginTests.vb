@@ -47,14 +47,8 @@ Public Class LoginTests
 
     <Fact>
     Public Sub AyudaAbreElPdfConElVisor()
-        Dim pdf As String = IO.Path.Combine(Application.StartupPath, "SELNEZA_HELP.pdf")
         Prog.En(Sub() Prog.P.AyudaToolStripMenuItem.PerformClick())
-        Dim visor As Process = Nothing
-        Prog.Esperar(Function()
-                         visor = Process.GetProcesses().FirstOrDefault(Function(p) Programa.LineaDeOrdenes(p.Id).Contains("mupdf") AndAlso Programa.LineaDeOrdenes(p.Id).Contains(pdf))
-                         Return visor IsNot Nothing
-                     End Function)
-        visor.Kill()
+        Prog.EsperarProceso("mupdf", IO.Path.Combine(Application.StartupPath, "SELNEZA_HELP.pdf")).Kill()
     End Sub
 
 End Class

@@ -206,7 +206,11 @@ Public Class EquipoTests
         Prog.Conectar(enlace)
         Try
             ' El equipo empieza con las alarmas 5 (bits 0 y 2) y 136 (bits 3 y 7)
-            Prog.En(Sub() Prog.P.AlarmasYEventosToolStripMenuItem.PerformClick())
+            ' Sin el texto de la vez anterior, que ya cumpliría la espera
+            Prog.En(Sub()
+                        Prog.P.txtAlarmas.Clear()
+                        Prog.P.AlarmasYEventosToolStripMenuItem.PerformClick()
+                    End Sub)
             Prog.Esperar(Function() Prog.P.txtAlarmas.Lines.Length > 1)
             Prog.En(Sub() Assert.Equal({"Alarma posición EEPROM dañada", "Alarma RELE dañado", "Alarma Pila", "Alarma No Definida", ""}, Prog.P.txtAlarmas.Lines))
             Prog.En(Sub() Prog.P.btBorrarAlarmas.PerformClick())
@@ -267,12 +271,7 @@ Public Class EquipoTests
         Prog.Conectar("USB")
         Prog.En(Sub() Prog.P.ActualizarFirmwareMenu.PerformClick())
         Prog.En(Sub() Assert.Equal("Desconectado", Prog.P.EstadoMenu.Text))
-        Dim cargador As Process = Nothing
-        Prog.Esperar(Function()
-                         cargador = Process.GetProcesses().FirstOrDefault(Function(p) Programa.LineaDeOrdenes(p.Id).Contains("SelnezaBootloader.exe"))
-                         Return cargador IsNot Nothing
-                     End Function)
-        cargador.Kill()
+        Prog.EsperarProceso("SelnezaBootloader.exe").Kill()
         Prog.Esperar(Function() Prog.Equipo.Recibidas("AA 00 05 0B") = 1)
         Prog.Equipo.VaciarLinea()
     End Sub
