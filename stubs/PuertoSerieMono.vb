@@ -5,7 +5,9 @@
 ' programa lo consulta en controles de paneles ocultos: al mostrarse el formulario se crean las
 ' ventanas de todos sus controles, como si Windows las buscara en el formulario, y se vuelven a
 ' crear las que se crearon antes que la de su padre (la del gráfico ZedGraph), que Mono deja fuera
-' de él. Con otros runtimes no hace nada.
+' de él. Al escalar el formulario a su fuente, Mono no cambia el tamaño de un contenedor (el gráfico)
+' y no coloca los controles ocultos cuando su padre cambia de tamaño: se hace aquí, con las anclas,
+' como en Windows. Con otros runtimes no hace nada.
 Imports System.IO.Ports
 Imports System.Reflection
 Imports System.Threading
@@ -14,6 +16,9 @@ Public Module PuertoSerieMono
 
     Public Sub Vigilar(ByVal puerto As SerialPort, ByVal formulario As System.Windows.Forms.Form)
         If Type.GetType("Mono.Runtime") Is Nothing Then Return
+        ' La escala de Mono es la del tamaño del formulario frente al que le dio el diseñador
+        Dim diseño As Size = CType(GetType(System.Windows.Forms.Form).GetField("clientsize_set", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(formulario), Size)
+        Anclar(formulario, formulario.ClientSize.Width / diseño.Width, formulario.ClientSize.Height / diseño.Height)
         ' Con Mono, la ventana de un control creada antes que la de su padre (la de ZedGraph, al
         ' darle tamaño en InitializeComponent) se queda fuera de él, sin verse: al mostrarse el
         ' formulario se vuelve a crear, ya dentro de su padre
@@ -55,6 +60,37 @@ Public Module PuertoSerieMono
         For Each hijo As System.Windows.Forms.Control In control.Controls
             If hijo.IsHandleCreated And Not control.IsHandleCreated Then creadas.Add(hijo)
             BuscarCreadas(hijo, creadas)
+        Next
+    End Sub
+
+    ' Escala el tamaño de los contenedores, de los que Mono solo escaló la posición, y hace que los
+    ' controles ocultos sigan sus anclas cada vez que se colocan los de su padre
+    Private Sub Anclar(ByVal control As System.Windows.Forms.Control, ByVal escalaX As Double, ByVal escalaY As Double)
+        AddHandler control.Layout, Sub() SeguirAnclas(control)
+        For Each hijo As System.Windows.Forms.Control In control.Controls
+            If TypeOf hijo Is System.Windows.Forms.ContainerControl Then
+                hijo.Size = New Size(CInt(hijo.Width * escalaX), CInt(hijo.Height * escalaY))
+            Else
+                Anclar(hijo, escalaX, escalaY)
+            End If
+        Next
+    End Sub
+
+    ' Coloca los hijos ocultos como Mono coloca los visibles: a su distancia de los bordes anclados
+    Private Sub SeguirAnclas(ByVal padre As System.Windows.Forms.Control)
+        Dim campo As Func(Of String, System.Windows.Forms.Control, Object) = Function(nombre, hijo) GetType(System.Windows.Forms.Control).GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(hijo)
+        For Each hijo As System.Windows.Forms.Control In padre.Controls
+            If CBool(campo("is_visible", hijo)) Then Continue For
+            Dim caja As Rectangle = hijo.Bounds
+            Dim derecha As Integer = padre.DisplayRectangle.Right - CInt(campo("dist_right", hijo))
+            Dim abajo As Integer = padre.DisplayRectangle.Bottom - CInt(campo("dist_bottom", hijo))
+            If (hijo.Anchor And System.Windows.Forms.AnchorStyles.Right) <> 0 Then
+                If (hijo.Anchor And System.Windows.Forms.AnchorStyles.Left) <> 0 Then caja.Width = Math.Max(0, derecha - caja.X) Else caja.X = derecha - caja.Width
+            End If
+            If (hijo.Anchor And System.Windows.Forms.AnchorStyles.Bottom) <> 0 Then
+                If (hijo.Anchor And System.Windows.Forms.AnchorStyles.Top) <> 0 Then caja.Height = Math.Max(0, abajo - caja.Y) Else caja.Y = abajo - caja.Height
+            End If
+            If caja <> hijo.Bounds Then hijo.Bounds = caja
         Next
     End Sub
 

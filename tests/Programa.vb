@@ -105,10 +105,10 @@ Public Class Programa
     End Function
 
     ''' <summary>
-    ''' Cuántos colores se ven en la pantalla donde el control está dentro de su padre (en un
+    ''' Los colores (ARGB) que se ven en la pantalla donde el control está dentro de su padre (en un
     ''' panel vacío, uno solo), mirando un píxel de cada dos.
     ''' </summary>
-    Public Function ColoresEnPantalla(ByVal control As Control) As Integer
+    Public Function ColoresEnPantalla(ByVal control As Control) As HashSet(Of Integer)
         Dim zona As Rectangle = Leer(Function() control.Parent.RectangleToScreen(control.Bounds))
         zona.Intersect(Screen.PrimaryScreen.Bounds)
         Using imagen As New Bitmap(zona.Width, zona.Height), g As Graphics = Graphics.FromImage(imagen)
@@ -119,7 +119,7 @@ Public Class Programa
                     colores.Add(imagen.GetPixel(x, y).ToArgb())
                 Next
             Next
-            Return colores.Count
+            Return colores
         End Using
     End Function
 

@@ -56,13 +56,13 @@ Public Class ArchivoTests
                     Assert.Equal(2, curvas("Pulsador2").Points.Count)
                 End Sub)
         ' El gráfico se ve en su panel, no solo en sus curvas
-        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico) > 1)
+        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico).Count > 1)
         Prog.En(Sub()
                     Prog.P.btGenerarGraficoCr2.PerformClick()
                     Dim tartas = Prog.P.Grafico.GraphPane.CurveList.OfType(Of PieItem)().Select(Function(c) c.Label.Text).ToArray()
                     Assert.Equal({"Pulsador Verde 1/2", "Pulsador Amarillo 0/2", "Pulsador Rojo 1/2", "Pulsador Blanco 0/2", "Pulsador Apagado 0/2"}, tartas)
                 End Sub)
-        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico) > 1)
+        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico).Count > 1)
     End Sub
 
     <Fact>

@@ -54,14 +54,15 @@ Public Class ArchivoTests
                     Assert.Equal(2, curvas("Pulsador3").Points.Count)
                 End Sub)
         ' El gráfico se ve en su panel, no solo en sus curvas
-        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico) > 1)
+        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico).Count > 1)
         Prog.En(Sub()
                     ' El botón del gráfico circular es local de InitializeComponent
                     CType(Prog.P.Panel1.Controls("btGenerarGraficoCrDrc"), Button).PerformClick()
                     Dim tartas = Prog.P.Grafico.GraphPane.CurveList.OfType(Of PieItem)().Select(Function(c) c.Label.Text).ToArray()
                     Assert.Equal({"Pulsador 1 1/2", "Pulsador 2 0/2", "Pulsador 3 1/2", "Pulsador 4 0/2", "Pulsador 5 0/2"}, tartas)
                 End Sub)
-        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico) > 1)
+        ' La tarta cabe en el gráfico: se ve el verde de la porción del pulsador 1
+        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico).Contains(Color.Green.ToArgb()))
     End Sub
 
     <Fact>

@@ -292,7 +292,7 @@ Public Class EquipoTests
                     Assert.Equal(18, p1.Points.Count)
                     Assert.Equal({4.0, 3.0, 3.0, 4.0}, Enumerable.Range(0, 4).Select(Function(i) p1.Points(i).Y).ToArray())
                 End Sub)
-        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico) > 1)
+        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico).Count > 1)
         Prog.En(Sub()
                     ' El grosor de línea vuelve a dibujar el gráfico que se ve
                     Prog.P.cbGrosorLineaGraph.SelectedIndex = 4
@@ -308,7 +308,8 @@ Public Class EquipoTests
                     ' Pulsaciones (valor 1) de las entradas 1 a 4 en los 45 registros
                     Assert.Equal({"Pulsador 1 4/16", "Pulsador 2 4/16", "Pulsador 3 4/16", "Pulsador 4 4/16", "Pulsador 5 0/16"}, tartas)
                 End Sub)
-        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico) > 1)
+        ' La tarta cabe en el gráfico: se ve el verde de la porción del pulsador 1
+        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico).Contains(Color.Green.ToArgb()))
     End Sub
 
     <Fact>
@@ -317,7 +318,7 @@ Public Class EquipoTests
                     Prog.P.GraficoMenu.PerformClick()
                     Prog.P.btGenerarGraficoLnIzq.PerformClick()
                 End Sub)
-        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico) > 1)
+        Prog.Esperar(Function() Prog.ColoresEnPantalla(Prog.P.Grafico).Count > 1)
         ' Se abre sobre el centro del gráfico, como con el botón derecho: ZedGraph rellena su menú
         ' al abrirlo y después llama a MyContextMenuBuilder
         Dim menu As ContextMenuStrip = Prog.P.Grafico.ContextMenuStrip
