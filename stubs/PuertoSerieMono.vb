@@ -14,6 +14,12 @@ Imports System.Threading
 
 Public Module PuertoSerieMono
 
+    ' Campos de Mono: la visibilidad propia de un control y sus distancias a los bordes derecho e
+    ' inferior de su padre (con otros runtimes no existen y quedan en Nothing)
+    Private ReadOnly visiblePropio As FieldInfo = GetType(System.Windows.Forms.Control).GetField("is_visible", BindingFlags.NonPublic Or BindingFlags.Instance)
+    Private ReadOnly distanciaDerecha As FieldInfo = GetType(System.Windows.Forms.Control).GetField("dist_right", BindingFlags.NonPublic Or BindingFlags.Instance)
+    Private ReadOnly distanciaAbajo As FieldInfo = GetType(System.Windows.Forms.Control).GetField("dist_bottom", BindingFlags.NonPublic Or BindingFlags.Instance)
+
     Public Sub Vigilar(ByVal puerto As SerialPort, ByVal formulario As System.Windows.Forms.Form)
         If Type.GetType("Mono.Runtime") Is Nothing Then Return
         ' La escala de Mono es la del tamaño del formulario frente al que le dio el diseñador
@@ -78,12 +84,12 @@ Public Module PuertoSerieMono
 
     ' Coloca los hijos ocultos como Mono coloca los visibles: a su distancia de los bordes anclados
     Private Sub SeguirAnclas(ByVal padre As System.Windows.Forms.Control)
-        Dim campo As Func(Of String, System.Windows.Forms.Control, Object) = Function(nombre, hijo) GetType(System.Windows.Forms.Control).GetField(nombre, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(hijo)
+        Dim zona As Rectangle = padre.DisplayRectangle
         For Each hijo As System.Windows.Forms.Control In padre.Controls
-            If CBool(campo("is_visible", hijo)) Then Continue For
+            If CBool(visiblePropio.GetValue(hijo)) Then Continue For
             Dim caja As Rectangle = hijo.Bounds
-            Dim derecha As Integer = padre.DisplayRectangle.Right - CInt(campo("dist_right", hijo))
-            Dim abajo As Integer = padre.DisplayRectangle.Bottom - CInt(campo("dist_bottom", hijo))
+            Dim derecha As Integer = zona.Right - CInt(distanciaDerecha.GetValue(hijo))
+            Dim abajo As Integer = zona.Bottom - CInt(distanciaAbajo.GetValue(hijo))
             If (hijo.Anchor And System.Windows.Forms.AnchorStyles.Right) <> 0 Then
                 If (hijo.Anchor And System.Windows.Forms.AnchorStyles.Left) <> 0 Then caja.Width = Math.Max(0, derecha - caja.X) Else caja.X = derecha - caja.Width
             End If
