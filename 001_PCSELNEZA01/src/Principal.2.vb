@@ -809,6 +809,7 @@ Partial Public Class Principal
         ProgressBar1.Value = 0        'Inicia el Progress Bar
 
         'Vaciamos la tabla cada vez que pidamos datos. Para borrar los anteriores
+        DataGrid2.DataSource = Nothing
         Variables.MiTablaTemp.Clear()
 
         PedirDatos(e)

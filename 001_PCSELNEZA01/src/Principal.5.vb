@@ -361,6 +361,7 @@ Partial Public Class Principal
         ProgressBar1.Value = 0
         ' Both temporary tables are emptied before the request so rows from an earlier download
         ' are not mixed with the new ones.
+        DataGrid2.DataSource = Nothing
         MiTablaTemp.Clear()
         MiTablaTemp2.Clear()
         PedirDatos(e)

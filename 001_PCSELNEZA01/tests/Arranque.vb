@@ -43,10 +43,6 @@ Public Class ProgramaPC
     ''' <summary>Pide los registros con la acción y espera a que la descarga de esos paquetes acabe.</summary>
     Public Sub Descargar(ByVal pedir As Action, ByVal paquetes As Integer)
         Dim antes As Integer = Equipo.Recibidas("AA 00 07 01")
-        ' Si la tabla se vacía estando enlazada, el DataGridView de Mono deja en ella una fila
-        ' nueva pendiente, que luego se exporta en blanco: se desenlaza antes, y la descarga la
-        ' vuelve a enlazar al acabar
-        En(Sub() P.DataGrid2.DataSource = Nothing)
         En(pedir)
         Equipo.EsperarRespuesta("AA 00 07 01", antes + paquetes)
         Esperar(Function() Variables.PaqueteActual = 0 AndAlso P.DataGrid2.DataSource Is Variables.MiTablaTemp2)

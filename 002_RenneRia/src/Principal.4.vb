@@ -700,6 +700,7 @@ Partial Public Class Principal
     ''' </summary>
     Private Sub PedirDatosRegistradorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PedirDatosRegistradorMenu.Click
         ProgressBar1.Value = 0
+        DataGrid2.DataSource = Nothing
         MiTablaTemp.Clear()
         MiTablaTemp2.Clear()
 

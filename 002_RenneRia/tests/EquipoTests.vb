@@ -18,12 +18,7 @@ Public Class EquipoTests
 
     Private Sub Descargar(ByVal enlace As String, ByVal paquetes As Integer)
         Dim antes As Integer = Prog.Equipo.Recibidas("AA 00 07 01", ProgramaRR.Linea(enlace))
-        ' Si la tabla se vacía estando enlazada, el DataGridView de Mono deja en ella una fila
-        ' nueva pendiente: se desenlaza antes, y la descarga la vuelve a enlazar al acabar
-        Prog.En(Sub()
-                    Prog.P.DataGrid2.DataSource = Nothing
-                    Prog.P.PedirDatosRegistradorMenu.PerformClick()
-                End Sub)
+        Prog.En(Sub() Prog.P.PedirDatosRegistradorMenu.PerformClick())
         Prog.EsperarMensaje("Registro Descargado Completo")
         Assert.Equal(antes + paquetes, Prog.Equipo.Recibidas("AA 00 07 01", ProgramaRR.Linea(enlace)))
     End Sub
