@@ -75,8 +75,15 @@ Public Class Programa
             End Try
             Dim textos = mensajes.Select(Function(f) CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f))).ToArray()
             If textos.Contains(texto) Then
+                ' Como quien pulsa Aceptar y sigue después: se espera a que acabe el hilo del aviso,
+                ' porque con Mono dos hilos con ventanas a la vez pueden chocar
                 For Each mensaje In mensajes
-                    mensaje.Invoke(Sub() mensaje.Close())
+                    Dim hilo As Thread = Nothing
+                    mensaje.Invoke(Sub()
+                                       If Form.InvokeRequired Then hilo = Thread.CurrentThread
+                                       mensaje.Close()
+                                   End Sub)
+                    If hilo IsNot Nothing Then hilo.Join(5000)
                 Next
                 Return
             End If

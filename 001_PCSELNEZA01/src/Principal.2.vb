@@ -807,9 +807,9 @@ Partial Public Class Principal
         ' completed download, so after an interrupted one the first request asks for the packet
         ' after the last one received.
         ProgressBar1.Value = 0        'Inicia el Progress Bar
+        DataGrid2.DataSource = Nothing
 
         'Vaciamos la tabla cada vez que pidamos datos. Para borrar los anteriores
-        DataGrid2.DataSource = Nothing
         Variables.MiTablaTemp.Clear()
 
         PedirDatos(e)

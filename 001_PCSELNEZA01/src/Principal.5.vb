@@ -359,9 +359,9 @@ Partial Public Class Principal
     Private Sub PedirDatosSelnezaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PedirDatosSelnezaMenu.Click
 
         ProgressBar1.Value = 0
+        DataGrid2.DataSource = Nothing
         ' Both temporary tables are emptied before the request so rows from an earlier download
         ' are not mixed with the new ones.
-        DataGrid2.DataSource = Nothing
         MiTablaTemp.Clear()
         MiTablaTemp2.Clear()
         PedirDatos(e)
