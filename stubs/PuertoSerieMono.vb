@@ -1,5 +1,5 @@
 ' Stand-in del aviso DataReceived de SerialPort, que Mono nunca lanza. Con Mono, un hilo vigila el
-' puerto y, cuando han llegado bytes y la línea lleva ~30 ms callada, lanza el DataReceived del
+' puerto y, cuando han llegado bytes y la línea lleva ~10 ms callada, lanza el DataReceived del
 ' propio puerto (por su OnDataReceived interno), así el manejador del programa recibe tramas
 ' enteras. Además, con Mono InvokeRequired solo es cierto en controles que ya tienen ventana, y el
 ' programa lo consulta en controles de paneles ocultos: al mostrarse el formulario se crean las
@@ -51,7 +51,7 @@ Public Module PuertoSerieMono
                                        End Try
                                        callado = If(bytes = anteriores, callado + 10, 0)
                                        anteriores = bytes
-                                       If bytes > 0 AndAlso callado >= 30 Then
+                                       If bytes > 0 AndAlso callado >= 10 Then
                                            lanzar.Invoke(puerto, {aviso})
                                            anteriores = 0
                                            callado = 0
