@@ -7,7 +7,8 @@
 ' crear las que se crearon antes que la de su padre (la del gráfico ZedGraph), que Mono deja fuera
 ' de él. Al escalar el formulario a su fuente, Mono no cambia el tamaño de un contenedor (el gráfico)
 ' y no coloca los controles ocultos cuando su padre cambia de tamaño: se hace aquí, con las anclas,
-' como en Windows. Con otros runtimes no hace nada.
+' como en Windows. Y el diálogo de ficheros olvida una última carpeta que ya no existe. Con otros
+' runtimes no hace nada.
 Imports System.IO.Ports
 Imports System.Reflection
 Imports System.Threading
@@ -22,6 +23,12 @@ Public Module PuertoSerieMono
 
     Public Sub Vigilar(ByVal puerto As SerialPort, ByVal formulario As System.Windows.Forms.Form)
         If Type.GetType("Mono.Runtime") Is Nothing Then Return
+        ' El diálogo de ficheros de Mono abre la última carpeta usada; si ya no existe abre el
+        ' Escritorio y, si este tampoco existe, rechaza cualquier nombre: se olvida, como en el
+        ' primer uso, y abre la carpeta actual
+        Dim configuracion As Type = GetType(System.Windows.Forms.Form).Assembly.GetType("System.Windows.Forms.MWFConfig")
+        Dim ultima As String = TryCast(configuracion.GetMethod("GetValue").Invoke(Nothing, {"FileDialog", "LastFolder"}), String)
+        If ultima IsNot Nothing AndAlso Not ultima.Contains("://") AndAlso Not IO.Directory.Exists(ultima) Then configuracion.GetMethod("RemoveClassValue").Invoke(Nothing, {"FileDialog", "LastFolder"})
         ' La escala de Mono es la del tamaño del formulario frente al que le dio el diseñador
         Dim diseño As Size = CType(GetType(System.Windows.Forms.Form).GetField("clientsize_set", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(formulario), Size)
         Anclar(formulario, formulario.ClientSize.Width / diseño.Width, formulario.ClientSize.Height / diseño.Height)
