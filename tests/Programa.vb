@@ -46,9 +46,9 @@ Public Class Programa
 
     ''' <summary>
     ''' Contesta al diálogo de fichero que abre la acción (el de Mono es un formulario): escribe la
-    ''' ruta y pulsa su botón de aceptar.
+    ''' ruta y pulsa su botón de aceptar (o el de cancelar).
     ''' </summary>
-    Public Sub ConDialogoFichero(ByVal accion As Action, ByVal ruta As String)
+    Public Sub ConDialogoFichero(ByVal accion As Action, ByVal ruta As String, Optional ByVal aceptar As Boolean = True)
         Form.BeginInvoke(accion)
         Dim dialogo As Form = Nothing
         Esperar(Function()
@@ -59,7 +59,7 @@ Public Class Programa
                Dim controles = Todos(dialogo).ToList()
                ' El nombre del fichero es el único ComboBox editable del diálogo
                controles.OfType(Of ComboBox)().First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso c.DropDownStyle = ComboBoxStyle.DropDown).Text = ruta
-               CType(dialogo.AcceptButton, Button).PerformClick()
+               CType(If(aceptar, dialogo.AcceptButton, dialogo.CancelButton), Button).PerformClick()
            End Sub)
         Esperar(Function() Not dialogo.Visible)
     End Sub
@@ -85,11 +85,31 @@ Public Class Programa
                                    End Sub)
                     If hilo IsNot Nothing Then hilo.Join(5000)
                 Next
+                ' Cerrados del todo, para que otro aviso igual que llegue después no se tome por este
+                Esperar(Function() Not Application.OpenForms.Cast(Of Form)().Any(Function(f) mensajes.Contains(f)))
                 Return
             End If
             If Now > limite Then Throw New TimeoutException("No aparece el mensaje '" & texto & "'; hay: " & String.Join(" | ", textos))
             Thread.Sleep(50)
         Loop
+    End Sub
+
+    ''' <summary>
+    ''' Escribe en la caja un número que no cabe en un byte y pulsa cada botón: cada uno debe
+    ''' avisar con el error de esa conversión.
+    ''' </summary>
+    Public Sub PulsarConNumeroFueraDeByte(ByVal caja As TextBox, ParamArray botones As Button())
+        Dim aviso As String = ""
+        Try
+            Dim numero As Byte = CByte("300")
+        Catch ex As OverflowException
+            aviso = ex.Message
+        End Try
+        En(Sub() caja.Text = "300")
+        For Each boton In botones
+            Form.BeginInvoke(Sub() boton.PerformClick())
+            EsperarMensaje(aviso)
+        Next
     End Sub
 
     ''' <summary>Espera a un proceso arrancado por el programa cuya línea de órdenes contenga esos textos.</summary>

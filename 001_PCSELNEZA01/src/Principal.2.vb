@@ -803,9 +803,9 @@ Partial Public Class Principal
     '------------------------------------------------------------------------------------------------
     Private Sub btnPedirDatos_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPedirDatos.Click
 
-        ' The bar and the table are cleared here, but PaqueteActual is not. It is 0 only after a
-        ' completed download, so after an interrupted one the first request asks for the packet
-        ' after the last one received.
+        ' The bar and the table are cleared here, and PaqueteActual too: after an interrupted
+        ' download it still holds the packet after the last one received.
+        Variables.PaqueteActual = 0
         ProgressBar1.Value = 0        'Inicia el Progress Bar
         DataGrid2.DataSource = Nothing
 

@@ -121,14 +121,18 @@ Partial Public Class Principal
     Private Sub btPedirParametro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btPedirParametro.Click
         Dim aux(6) As Byte
 
-        ' CUShort throws on text that is not a whole number from 0 to 65535.
-        intIdParametro = CUShort(txtIdParametro.Text)
+        ' The id must fit in one byte: CByte throws on text that is not a number from 0 to 255,
+        ' and then the error is shown and nothing is sent.
+        Try
+            intIdParametro = CByte(txtIdParametro.Text)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         ' Frame layout is start byte &HAA, 0, total frame length (6 here, the same count passed to
         ' EnviaTrama), command 7, parameter id, end byte &H55.
         aux(0) = &HAA : aux(1) = 0 : aux(2) = 6 : aux(3) = 7
-        ' The id must fit in one byte, so an id above 255 throws OverflowException when it is
-        ' stored here.
         aux(4) = intIdParametro
         aux(5) = &H55
 
@@ -137,13 +141,21 @@ Partial Public Class Principal
 
     Private Sub btModificarParametro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btModificarParametro.Click
         Dim aux(8) As Byte
-        Dim idParam As Integer = CInt(txtIdParametro.Text)
-        Dim valParamUnsigned As UInt16 = CUShort(txtValorParametro.Text)
+        Dim idParam As Integer
+        Dim valParamUnsigned As UInt16
+        ' Text that is not a number in range (id 0 to 255, value 0 to 65535) throws: the error is
+        ' shown and nothing is sent.
+        Try
+            idParam = CByte(txtIdParametro.Text)
+            valParamUnsigned = CUShort(txtValorParametro.Text)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         ' Same framing as the read request, with command 8 and total length 8: id, then the value
         ' high byte first.
         aux(0) = &HAA : aux(1) = 0 : aux(2) = 8 : aux(3) = 8
-        ' The id must be 0 to 255 to fit in the byte.
         aux(4) = idParam
         ' The value is split big-endian. For example, 1000 = &H03E8 gives aux(5) = 3 and aux(6) =
         ' &HE8 (232).
@@ -251,8 +263,9 @@ Partial Public Class Principal
         ' Only horizontal zoom is allowed, so the five color rows stay fixed.
         zgc.IsEnableVZoom = False
 
-        ' An empty grid leaves a cleared pane with only the title set.
-        If grid.RowCount = 0 Then Exit Sub
+        ' An empty grid leaves a cleared pane with only the title set. Its last row is the entry
+        ' row, which holds no data, so a grid of one row is empty too.
+        If grid.RowCount < 2 Then Exit Sub
 
         ' Leemos los datos del grid
         For j = 0 To grid.RowCount - 2
@@ -264,9 +277,13 @@ Partial Public Class Principal
 
             ' Se lee el puslador
             puls = CInt(grid.Rows(j).Cells(3).Value)
+            ' Se leen la entrada y su valor
+            Entrada = CInt(grid.Rows(j).Cells(1).Value)
+            Valor = CInt(grid.Rows(j).Cells(2).Value)
 
             If (Entrada = 1 Or Entrada = 2 Or Entrada = 3 Or Entrada = 4) And Valor = 1 Then
                 ' Se crea la fecha
+                Fecha = Convert.ToDateTime(FechaTemp)
                 Fech = New XDate(Fecha.Year, Fecha.Month, Fecha.Day, Fecha.Hour, Fecha.Minute, Fecha.Second, Fecha.Millisecond)
 
                 ' A code outside 0 to 4 is in no color count but is still plotted and counted in

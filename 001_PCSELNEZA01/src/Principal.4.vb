@@ -474,7 +474,7 @@ Partial Public Class Principal
         myPane.XAxis.IsVisible = True
         myPane.YAxis.IsVisible = False
         myPane.X2Axis.IsVisible = False
-        myPane.Y2Axis.IsVisible = False
+        myPane.Y2Axis.IsVisible = True
         zgc.AxisChange()
 
         ' Forzar a ZedGraphControl a volver a dibujar el proyeto

@@ -241,9 +241,9 @@ Partial Public Class Principal
             Next
 
         Catch ex As Exception
-            ' On any error the caller's table is replaced by a new empty one, so rows already
-            ' copied are discarded. Tabla needs at least as many columns as the grid.
-            Tabla = New System.Data.DataTable
+            ' On any error it is shown, and the caller's table keeps the rows already copied.
+            ' Tabla needs at least as many columns as the grid.
+            MsgBox(ex.Message)
 
         End Try
 
@@ -334,9 +334,9 @@ Partial Public Class Principal
 
         Dim sCurrDir As String
         sCurrDir = CurDir()
-        ' CurDir is the process working directory, which can differ from Application.StartupPath
-        ' used for the CSV and help files.
-        Shell(CurDir() & "\" & "SelnezaBootloader.exe", AppWinStyle.NormalFocus)
+        ' The bootloader is looked for beside the program, like the CSV and help files: CurDir is
+        ' the process working directory, which can differ from Application.StartupPath.
+        Shell(Application.StartupPath & "\" & "SelnezaBootloader.exe", AppWinStyle.NormalFocus)
 
 
     End Sub
@@ -358,6 +358,8 @@ Partial Public Class Principal
 
     Private Sub PedirDatosSelnezaToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PedirDatosSelnezaMenu.Click
 
+        ' The download starts again from packet 0, even after one that was cut short.
+        Variables.PaqueteActual = 0
         ProgressBar1.Value = 0
         DataGrid2.DataSource = Nothing
         ' Both temporary tables are emptied before the request so rows from an earlier download
@@ -393,9 +395,11 @@ Partial Public Class Principal
     Private Sub btLogin_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btLogin.Click
 
 
+        ' Las claves están en el fichero de configuración (App.config); String.Equals no da por
+        ' buena una clave vacía si falta la de ese usuario.
         ' Only these two spellings are accepted; the melnerix check below is exact.
         If txtUsuario.Text = "u1" Or txtUsuario.Text = "U1" Then
-            If mtxtPassword.Text = "1234" Then
+            If String.Equals(mtxtPassword.Text, ConfigurationManager.AppSettings("ClaveU1")) Then
 
                 Logeado = True
                 PanelLogueo.Visible = False
@@ -429,7 +433,7 @@ Partial Public Class Principal
         End If
 
         If txtUsuario.Text = "u2" Or txtUsuario.Text = "U2" Then
-            If mtxtPassword.Text = "5678" Then
+            If String.Equals(mtxtPassword.Text, ConfigurationManager.AppSettings("ClaveU2")) Then
 
                 Logeado2 = True
                 PanelLogueo.Visible = False
@@ -463,7 +467,7 @@ Partial Public Class Principal
         End If
 
         If txtUsuario.Text = "melnerix" Then
-            If mtxtPassword.Text = "31415" Then
+            If String.Equals(mtxtPassword.Text, ConfigurationManager.AppSettings("ClaveMelnerix")) Then
 
                 LogeadoMelnerix = True
                 PanelLogueo.Visible = False
@@ -636,6 +640,8 @@ Partial Public Class Principal
         Dim s As String
         s = ""
         Dim filtro As String
+        ' Sin serie o sin coche elegidos no hay ID que enviar
+        If Me.ComboBoxSerie.SelectedItem Is Nothing Or Me.ComboBoxCoche.SelectedItem Is Nothing Then Exit Sub
         filtro = "Serie = " & Me.ComboBoxSerie.SelectedItem.ToString & "AND coche = " & Me.ComboBoxCoche.SelectedItem.ToString
         Dim filas As DataRow() = MiTablaIDs.Select(filtro)
         ' With several matching rows only the last one is kept.
@@ -643,10 +649,9 @@ Partial Public Class Principal
             s = filas(i)(0).ToString & "-" & filas(i)(1).ToString & "-" & filas(i)(2).ToString & "-" & filas(i)(3).ToString
         Next
 
-        ' Eight spaces of padding reach sixteen characters only if the joined row is at least
-        ' eight long. "12-3-4-5" is eight, giving sixteen. If no row matches, s holds only the
-        ' padding and Chars(8) throws.
-        s = s & "        "
+        ' Spaces pad the joined row to sixteen characters, the sixteen sent; a longer row is cut
+        ' there. If no row matches, sixteen spaces are sent.
+        s = s.PadRight(16)
         ' AscW above 255 makes CByte overflow, so only characters in that range can be sent.
         p(4) = CByte(AscW(s.Chars(0)))
         p(5) = CByte(AscW(s.Chars(1)))
@@ -777,11 +782,10 @@ Partial Public Class Principal
 
         Try
             ' The whole array is written, not lon bytes. ReDim p(5) gives six elements, so callers
-            ' that fill five send a sixth byte of zero. A failed write is ignored and the function
-            ' always returns True.
+            ' that fill five send a sixth byte of zero. A failed write returns False.
             SerialPort1.Write(mBuffer, 0, mBuffer.Length) ''mandamos al puerto
         Catch f As Exception
-
+            Return False
         End Try
 
         Return True
@@ -812,7 +816,7 @@ Partial Public Class Principal
         ' InStrRev gives the 1-based position of the last backslash, which as a 0-based Substring
         ' start begins just after it. "C:\app\SELNEZA_ID.csv" gives 7, and Substring(7) is
         ' "SELNEZA_ID.csv".
-        LbFechaFicheroCodigos.Text = "Nombre: " & NombreFichero.Substring(InStrRev(NombreFichero, "\"))
+        LbNombreFicheroCodigos.Text = "Nombre: " & NombreFichero.Substring(InStrRev(NombreFichero, "\"))
         LbFechaFicheroCodigos.Text = "Fecha Modificado: " & FechaModificacion(NombreFichero).ToString
     End Sub
 

@@ -61,13 +61,13 @@ Partial Public Class Principal
                 MiTabla.Rows.Add(Fila)
             Loop
 
-            myStream.Close()
 
 
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
-
+            ' Se cierra también cuando una línea no cabe en la tabla
+            If myStream IsNot Nothing Then myStream.Close()
         End Try
 
         ' This returns the shared MiTabla even after an error. Every caller holds the same object,
@@ -244,12 +244,12 @@ Partial Public Class Principal
                 MiTablaCodigos.Rows.Add(Fila)
             Loop
 
-            myStream.Close()
 
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
-
+            ' Se cierra también cuando una línea no cabe en la tabla
+            If myStream IsNot Nothing Then myStream.Close()
         End Try
 
         Return MiTablaCodigos
@@ -286,12 +286,12 @@ Partial Public Class Principal
                 MiTablaIDs.Rows.Add(Fila)
             Loop
 
-            myStream.Close()
 
         Catch ex As Exception
             MsgBox(ex.Message)
         Finally
-
+            ' Se cierra también cuando una línea no cabe en la tabla
+            If myStream IsNot Nothing Then myStream.Close()
         End Try
 
         Return MiTablaIDs
@@ -351,19 +351,19 @@ Partial Public Class Principal
         Dim texto As String
         Dim sw As New System.IO.StreamWriter(RutaCompletaArchivo)
 
-        ' Escribir las columnas de la fila
-        texto = ""
-        ' Mid takes characters 3 to 5 of the id; for example "AB123X" gives "123". These lines run
-        ' before the Try, so a grid with fewer than two rows throws to the caller.
-        texto = "Serie" & Separador & Mid(txtIdTren.Text, 3, 3) & Separador & "Inicio" & Separador & dt.Item(0, 0).Value.ToString & " - " & dt.Item(1, 0).Value.ToString
-        sw.WriteLine(texto)
-        ' Row RowCount - 2 is the last row written below, so "Fin" matches the final exported row.
-        texto = "Coche" & Separador & txtIdTren.Text.Trim & Separador & "Fin" & Separador & dt.Item(0, dt.RowCount - 2).Value.ToString & " - " & dt.Item(1, dt.RowCount - 2).Value.ToString
-        sw.WriteLine(texto)
-        texto = ""
-        sw.WriteLine(texto)
-
         Try
+            ' Escribir las columnas de la fila
+            texto = ""
+            ' Mid takes characters 3 to 5 of the id; for example "AB123X" gives "123". A grid with
+            ' fewer than two rows throws here; the Catch shows it and the file is still closed.
+            texto = "Serie" & Separador & Mid(txtIdTren.Text, 3, 3) & Separador & "Inicio" & Separador & dt.Item(0, 0).Value.ToString & " - " & dt.Item(1, 0).Value.ToString
+            sw.WriteLine(texto)
+            ' Row RowCount - 2 is the last row written below, so "Fin" matches the final exported row.
+            texto = "Coche" & Separador & txtIdTren.Text.Trim & Separador & "Fin" & Separador & dt.Item(0, dt.RowCount - 2).Value.ToString & " - " & dt.Item(1, dt.RowCount - 2).Value.ToString
+            sw.WriteLine(texto)
+            texto = ""
+            sw.WriteLine(texto)
+
             ' The last grid row is never written.
             For i As Integer = 0 To dt.RowCount - 2 Step 1
                 esPrimero = True

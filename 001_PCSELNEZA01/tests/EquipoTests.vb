@@ -38,7 +38,9 @@ Public Class EquipoTests
     Public Sub PedirDatosDescargaLosPaquetesYSaltaLosRegistrosVacios()
         Prog.Conectar()
         Try
-            ' 45 registros en dos paquetes de 41; los 37 huecos del segundo no dan filas
+            ' 45 registros en dos paquetes de 41; los 37 huecos del segundo no dan filas. Como
+            ' tras una descarga cortada después del paquete 0: la nueva empieza por el 0
+            Prog.En(Sub() Variables.PaqueteActual = 1)
             Prog.Descargar(Sub() Prog.P.PedirDatosSelnezaMenu.PerformClick(), 2)
             Prog.En(Sub()
                         Assert.Equal(1, Prog.P.ProgressBar1.Maximum)
@@ -50,6 +52,7 @@ Public Class EquipoTests
                         ' Cada campo con su valor más alto
                         Assert.Equal("31/12/2031|23:59:59.9|11|ByPass activado|Blanco", Fila(tabla, 44))
                     End Sub)
+            Assert.Equal(1, Prog.Equipo.Recibidas("AA 00 07 01 00 00"))
             Assert.Equal(1, Prog.Equipo.Recibidas("AA 00 07 01 00 01"))
         Finally
             Prog.Desconectar()
@@ -142,6 +145,9 @@ Public Class EquipoTests
                         Prog.P.btPedirParametro.PerformClick()
                     End Sub)
             Prog.Esperar(Function() Prog.P.txtIdParametro.Text = "4" AndAlso Prog.P.txtValorParametro.Text = "0")
+            ' Un id que no cabe en un byte: se avisa y no se envía nada
+            Prog.PulsarConNumeroFueraDeByte(Prog.P.txtIdParametro, Prog.P.btPedirParametro, Prog.P.btModificarParametro)
+            Assert.Equal(0, Prog.Equipo.Salida().Count(Function(l) l.StartsWith("serie recibe: AA 00 06 07 2C") Or l.StartsWith("serie recibe: AA 00 08 08 2C")))
         Finally
             Prog.Desconectar()
         End Try
@@ -207,7 +213,23 @@ Public Class EquipoTests
                         Prog.P.btModificarIDtrenParametro.PerformClick()
                     End Sub)
             Prog.Esperar(Function() Prog.P.EstadoMenu.Text = "Conectado con : 2-121-2-5       ")
+            ' Sin coche elegido no se envía nada; un ID de menos de ocho caracteres va con
+            ' espacios hasta los dieciséis
+            Prog.En(Sub()
+                        Prog.P.ComboBoxSerie.SelectedItem = "120"
+                        Prog.P.btModificarIDtrenParametro.PerformClick()
+                        Prog.P.ComboBoxCoche.SelectedItem = "3"
+                        Variables.MiTablaIDs.Rows(2)(0) = ""
+                        Variables.MiTablaIDs.Rows(2)(3) = ""
+                        Prog.P.btModificarIDtrenParametro.PerformClick()
+                    End Sub)
+            Prog.Esperar(Function() Prog.P.EstadoMenu.Text = "Conectado con : -120-3-         ")
+            Assert.Equal(2, Prog.Equipo.Recibidas("AA 00 15 06"))
         Finally
+            Prog.En(Sub()
+                        Variables.MiTablaIDs.Rows(2)(0) = "1"
+                        Variables.MiTablaIDs.Rows(2)(3) = "3"
+                    End Sub)
             Prog.Desconectar()
             Prog.Equipo.Reiniciar()
         End Try
@@ -260,8 +282,15 @@ Public Class EquipoTests
     <Fact>
     Public Sub ActualizarFirmwareArrancaElCargador()
         Prog.Conectar()
-        ' Manda 0B y desconecta en seguida, para dejar el puerto al cargador
-        Prog.En(Sub() Prog.P.ActualizarFirmwareMenu.PerformClick())
+        ' Manda 0B y desconecta en seguida, para dejar el puerto al cargador, que está junto al
+        ' programa aunque la carpeta actual sea otra
+        Dim carpeta As String = IO.Directory.GetCurrentDirectory()
+        IO.Directory.SetCurrentDirectory(IO.Path.GetTempPath())
+        Try
+            Prog.En(Sub() Prog.P.ActualizarFirmwareMenu.PerformClick())
+        Finally
+            IO.Directory.SetCurrentDirectory(carpeta)
+        End Try
         Prog.En(Sub() Assert.Equal("Desconectado", Prog.P.EstadoMenu.Text))
         Prog.EsperarProceso("SelnezaBootloader.exe").Kill()
         Prog.Esperar(Function() Prog.Equipo.Recibidas("AA 00 05 0B") = 1)
@@ -275,6 +304,8 @@ Public Class EquipoTests
             Prog.En(Sub()
                         Prog.P.ConfigurarParametrosMenu.PerformClick()
                         Prog.P.btclearcnt.PerformClick()
+                        ' Como tras una descarga cortada: la nueva empieza por el paquete 0
+                        Variables.PaqueteActual = 1
                     End Sub)
             Prog.Descargar(Sub() Prog.P.btnPedirDatos.PerformClick(), 2)
             Prog.En(Sub()
