@@ -115,8 +115,8 @@ Partial Public Class Principal
         For Each sPort As String In System.IO.Ports.SerialPort.GetPortNames()
             SelPuertoMenu.Items.Add(sPort)
         Next
-        ' After a rebuild the first port is selected again.
-        SelPuertoMenu.SelectedIndex = 0
+        ' After a rebuild the first port is selected again, if there is one.
+        If SelPuertoMenu.Items.Count > 0 Then SelPuertoMenu.SelectedIndex = 0
     End Sub
 
     Private Sub Timer1_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer1.Tick
@@ -150,10 +150,10 @@ Partial Public Class Principal
                     BufferCompleto(i) = SerialPort1.ReadByte
                 Next i
 
-                ' A frame starting with 85 carries its total length at index 2. If that differs
-                ' from the bytes read, they are kept and the rest is awaited. For example, a
+                ' A frame starting with 85 carries its total length at index 2. If that is more
+                ' than the bytes read, they are kept and the rest is awaited. For example, a
                 ' length of 20 with 12 bytes read stores 12.
-                If BufferCompleto(0) = 85 And Not (BufferCompleto(2) = NumBytes) Then
+                If BufferCompleto(0) = 85 And BufferCompleto(2) > NumBytes Then
                     'En algunos casos no estamos recibiendo toda la trama
                     NumBytesRestantes = NumBytes
                     Exit Sub
@@ -167,11 +167,28 @@ Partial Public Class Principal
                 For j = 0 To NumBytes - 1
                     BufferCompleto(NumBytesRestantes + j) = SerialPort1.ReadByte
                 Next j
-                ' Only one continuation is joined. The combined bytes are passed on and the
-                ' counter resets, whatever their count.
+                ' The combined bytes are passed on once they reach the frame's length; until then
+                ' they are kept and the next bytes are awaited.
                 NumBytes = NumBytes + NumBytesRestantes
+                If BufferCompleto(2) > NumBytes Then
+                    NumBytesRestantes = NumBytes
+                    Exit Sub
+                End If
                 NumBytesRestantes = 0
             End If
+
+            ' Varias tramas leídas juntas: se procesa cada una con su longitud y se sigue con el
+            ' resto, que puede ser el principio de otra trama
+            Do While BufferCompleto(0) = 85 And BufferCompleto(2) > 3 And BufferCompleto(2) < NumBytes
+                Dim LongitudTrama As Integer = BufferCompleto(2)
+                tratatrama(BufferCompleto, LongitudTrama)
+                NumBytes = NumBytes - LongitudTrama
+                Array.Copy(BufferCompleto, LongitudTrama, BufferCompleto, 0, NumBytes)
+                If BufferCompleto(0) = 85 And BufferCompleto(2) > NumBytes Then
+                    NumBytesRestantes = NumBytes
+                    Exit Sub
+                End If
+            Loop
 
             'Enviamos la trama a procesar
             tratatrama(BufferCompleto, NumBytes)
@@ -264,9 +281,15 @@ Partial Public Class Principal
 
     Private Sub btPedirParametro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btPedirParametro.Click
 
-        ' CUShort throws on empty or non-numeric text. The ID travels in one byte, so it has to be
-        ' 0 to 255.
-        intIdParametro = CUShort(txtIdParametro.Text)
+        ' The ID travels in one byte, so it has to be 0 to 255. CByte throws on empty or
+        ' non-numeric text, or on a value out of that range: the error is shown and nothing is
+        ' sent.
+        Try
+            intIdParametro = CByte(txtIdParametro.Text)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         Dim pedir_Parametro(6) As Byte
 
@@ -289,10 +312,17 @@ Partial Public Class Principal
 
     Private Sub btModificarParametro_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btModificarParametro.Click
 
-        ' The conversions throw on text that isn't a number in range. The value must be 0 to
-        ' 65535.
-        Dim intIdParametro1 As Integer = CInt(txtIdParametro.Text)
-        Dim intValorParametro As UShort = CUShort(txtValorParametro.Text)
+        ' The conversions throw on text that isn't a number in range: the error is shown and
+        ' nothing is sent. The ID must be 0 to 255 and the value 0 to 65535.
+        Dim intIdParametro1 As Integer
+        Dim intValorParametro As UShort
+        Try
+            intIdParametro1 = CByte(txtIdParametro.Text)
+            intValorParametro = CUShort(txtValorParametro.Text)
+        Catch ex As Exception
+            MsgBox(ex.Message)
+            Exit Sub
+        End Try
 
         Dim modificar_Parametro(8) As Byte
 

@@ -597,11 +597,13 @@ Partial Public Class Principal
                 Next indice
                 Variables.MiTabla.Rows.Add(Fila) 'Añadimos la fila a la tabla
             Loop
-            StreamLector.Close() 'Cerramos el archivo
 
         Catch ex As Exception
             MsgBox(ex.Message)
             'Si hubiera cualquier error ayudaría a saber cuál fue el error a corregir
+        Finally
+            'Cerramos el archivo, también tras un error
+            If StreamLector IsNot Nothing Then StreamLector.Close()
         End Try
         Return Variables.MiTabla
     End Function
@@ -732,11 +734,13 @@ Partial Public Class Principal
                 Next indice
                 Variables.MiTablaCodigos.Rows.Add(Fila) 'Añadimos la fila a la tabla
             Loop
-            StreamLector.Close() 'Cerramos el archivo
 
         Catch ex As Exception
             MsgBox(ex.Message)
             'Si hubiera cualquier error ayudaría a saber cuál fue el error a corregir
+        Finally
+            'Cerramos el archivo, también tras un error
+            If StreamLector IsNot Nothing Then StreamLector.Close()
         End Try
         Return Variables.MiTablaCodigos
     End Function

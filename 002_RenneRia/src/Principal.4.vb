@@ -39,14 +39,14 @@ Partial Public Class Principal
                 MiTablaIDs.Rows.Add(MiFilaTabla)
             Loop
 
-            'cerramos el archivo
-            Archivo.Close()
 
 
         Catch ex As Exception
 
             MsgBox(ex.Message)
         Finally
+            'cerramos el archivo, también cuando una línea no cabe en la tabla
+            If Archivo IsNot Nothing Then Archivo.Close()
         End Try
 
         ' This returns the shared MiTablaIDs, the same instance every time, not a new table.
@@ -102,20 +102,20 @@ Partial Public Class Principal
         Dim Archivo As New StreamWriter(RutaCompletaArchivo)
         Dim RegistroACopiar As String = ""
 
-        ' Item takes column first, then row. Column 0 and column 1 of the first row form the start
-        ' timestamp. Only the first three characters of the id go on the ID line.
-        RegistroACopiar = "ID   " & Separador & Mid(txtIdRegDat.Text, 1, 3) & Separador & "Inicio" & Separador & dt.Item(0, 0).Value.ToString & " - " & dt.Item(1, 0).Value.ToString
-        Archivo.WriteLine(RegistroACopiar)
-        ' The last data row is taken as RowCount - 2, which leaves out the grid's final row, the
-        ' entry row for new input. The Item calls here run outside the Try, so a grid with no data
-        ' rows raises to the caller.
-        RegistroACopiar = "NOMBRE" & Separador & txtIdRegDat.Text.Trim & Separador & "Fin" & Separador & dt.Item(0, dt.RowCount - 2).Value.ToString & " - " & dt.Item(1, dt.RowCount - 2).Value.ToString
-        Archivo.WriteLine(RegistroACopiar)
-        ' A blank line separates the two header lines from the table.
-        RegistroACopiar = ""
-        Archivo.WriteLine(RegistroACopiar)
-
         Try
+            ' Item takes column first, then row. Column 0 and column 1 of the first row form the start
+            ' timestamp. Only the first three characters of the id go on the ID line.
+            RegistroACopiar = "ID   " & Separador & Mid(txtIdRegDat.Text, 1, 3) & Separador & "Inicio" & Separador & dt.Item(0, 0).Value.ToString & " - " & dt.Item(1, 0).Value.ToString
+            Archivo.WriteLine(RegistroACopiar)
+            ' The last data row is taken as RowCount - 2, which leaves out the grid's final row, the
+            ' entry row for new input. A grid with no data rows throws here; the Catch shows it and
+            ' the file is still closed.
+            RegistroACopiar = "NOMBRE" & Separador & txtIdRegDat.Text.Trim & Separador & "Fin" & Separador & dt.Item(0, dt.RowCount - 2).Value.ToString & " - " & dt.Item(1, dt.RowCount - 2).Value.ToString
+            Archivo.WriteLine(RegistroACopiar)
+            ' A blank line separates the two header lines from the table.
+            RegistroACopiar = ""
+            Archivo.WriteLine(RegistroACopiar)
+
             For igr = 0 To dt.RowCount - 2
                 primeravuelta = True
                 For i = 0 To dt.ColumnCount - 1
@@ -567,8 +567,8 @@ Partial Public Class Principal
         ' row or this throws.
         saveFD.FileName = Replace(DataGrid2.Item(0, 0).Value.ToString, "/", "") & "_" & txtIdRegDat.Text
 
-        'Mostramos el dialogo
-        saveFD.ShowDialog()
+        'Mostramos el dialogo; al cancelar, FileName sigue con el nombre sugerido
+        If saveFD.ShowDialog() <> DialogResult.OK Then Return
         If saveFD.FileName = "" Then Return
 
         Dim Archivo As New StreamWriter(saveFD.FileName)
@@ -595,10 +595,10 @@ Partial Public Class Principal
                 Next
                 Tabla.Rows.Add(MiFila)
             Next
-        Catch
-            ' On any failure the caller's table is replaced by a new empty table with no columns,
-            ' and any rows copied so far are dropped.
-            Tabla = New DataTable()
+        Catch ex As Exception
+            ' On any failure the error is shown, and the caller's table keeps the rows copied so
+            ' far.
+            MsgBox(ex.Message)
         End Try
     End Sub
 
@@ -676,9 +676,9 @@ Partial Public Class Principal
         DesconectarMenu_Click(Me, e)
         Dim CurrentDir As String
         CurrentDir = CurDir()
-        ' CurDir is the process's current directory, which can differ from the folder of the
-        ' executable.
-        Shell(CurDir() & "\SelnezaBootloader.exe", AppWinStyle.NormalFocus)
+        ' The bootloader is looked for in the folder of the executable: CurDir is the process's
+        ' current directory, which can differ from it.
+        Shell(Application.StartupPath() & "\SelnezaBootloader.exe", AppWinStyle.NormalFocus)
 
     End Sub
     Private Sub ComprobarVersionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComprobarVersionMenu.Click
@@ -696,9 +696,10 @@ Partial Public Class Principal
 
     ''' <summary>
     ''' The progress bar and both tables are reset before the download, because AddFilaTabla appends
-    ''' to them.
+    ''' to them, and the download starts again from packet 0, even after one that was cut short.
     ''' </summary>
     Private Sub PedirDatosRegistradorToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PedirDatosRegistradorMenu.Click
+        PaqueteActual = 0
         ProgressBar1.Value = 0
         DataGrid2.DataSource = Nothing
         MiTablaTemp.Clear()

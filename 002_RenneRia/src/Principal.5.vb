@@ -6,10 +6,12 @@ Partial Public Class Principal
     Private Sub btLogin_Click(sender As Object, e As EventArgs) Handles btLogin.Click
 
         ' comprobar los datos contra la base de datos.. pero de momento lo dejaremos así...
+        ' Las claves están en el fichero de configuración (App.config); String.Equals no da por
+        ' buena una clave vacía si falta la de ese usuario.
 
         If txtUsuario.Text = "u1" Or txtUsuario.Text = "U1" Then
 
-            If mtxtPassword.Text = "1234" Then
+            If String.Equals(mtxtPassword.Text, ConfigurationManager.AppSettings("ClaveU1")) Then
 
                 ' The three role blocks set the same items. They differ only in CodigosIdMenu,
                 ' CodigosEventosMenu, ConfigurarParametrosMenu and ProbadorMenu, which u1 gets
@@ -56,7 +58,7 @@ Partial Public Class Principal
 
         If txtUsuario.Text = "u2" Or txtUsuario.Text = "U2" Then
 
-            If mtxtPassword.Text = "5678" Then
+            If String.Equals(mtxtPassword.Text, ConfigurationManager.AppSettings("ClaveU2")) Then
 
                 Logeado2 = True
 
@@ -99,7 +101,7 @@ Partial Public Class Principal
 
         If txtUsuario.Text = "admin" Then
 
-            If mtxtPassword.Text = "31415" Then
+            If String.Equals(mtxtPassword.Text, ConfigurationManager.AppSettings("ClaveAdmin")) Then
 
                 LogeadoAdmin = True
 
@@ -241,9 +243,8 @@ Partial Public Class Principal
 
     Private Sub btPedirIDRegDat_Click_1(sender As Object, e As EventArgs) Handles btPedirID.Click
 
-        ' Declared one slot larger than the other five-byte frames, so the 85 at index 4 is kept
-        ' and sent, and the checksum lands at index 5.
-        Dim EnviaPide(6) As Byte
+        ' Like the other five-byte frames, the checksum replaces the 85 at index 4.
+        Dim EnviaPide(5) As Byte
         EnviaPide(0) = 170 '= 0xAA
         EnviaPide(1) = 0
         EnviaPide(2) = 5
@@ -268,6 +269,9 @@ Partial Public Class Principal
         Dim EnviaPide(21) As Byte
         Dim IDenString As String = ""
 
+        ' Sin ID elegido no hay nada que enviar
+        If Me.ComboBoxSerie.SelectedItem Is Nothing Then Exit Sub
+
         ' DataTable.Select filter. If several rows match, the loop keeps only the last one; if
         ' none match, IDenString stays empty.
         Dim filtro2 As String = "ID = " + Me.ComboBoxSerie.SelectedItem.ToString
@@ -277,10 +281,9 @@ Partial Public Class Principal
             IDenString = DataR.ElementAt(i)(0).ToString + "-" + DataR.ElementAt(i)(1).ToString
         Next
 
-        ' The eight spaces make up for short IDs, but indexes 0-15 only exist if the joined text
-        ' is at least 8 characters. Example: "12-ABC" has 6 characters, padding gives 14, and
-        ' IDenString(14) throws. Anything past 16 characters is not sent.
-        IDenString = IDenString + "        "
+        ' Spaces pad short IDs to the 16 characters sent. Example: "12-ABC" has 6 characters and
+        ' goes out with 10 spaces. Anything past 16 characters is not sent.
+        IDenString = IDenString.PadRight(16)
 
         EnviaPide(0) = 170 '= 0xAA
         EnviaPide(1) = 0
@@ -401,11 +404,11 @@ Partial Public Class Principal
         ' carries this byte already filled in.
         mBuffer(mBuffer.Length - 2) = LRC
 
-        ' Write errors are swallowed and the function always returns True, so callers cannot tell
-        ' a failed write from a good one.
+        ' A failed write returns False.
         Try
             SerialPort1.Write(mBuffer, 0, mBuffer.Length - 1)
         Catch ex As Exception
+            Return False
         End Try
 
         Return True
@@ -442,7 +445,7 @@ Partial Public Class Principal
         ExportDatasetToCsvSinCabecera(ficheroCodigos, Separador, DataGridViewCodigosEventos)
 
         'Ponemos el nombre del fichero
-        LbFechaFicheroCodigos.Text = "Nombre: " & ficheroCodigos.Substring(InStrRev(ficheroCodigos, "\"))
+        LbNombreFicheroCodigos.Text = "Nombre: " & ficheroCodigos.Substring(InStrRev(ficheroCodigos, "\"))
 
         'Ponemos la fecha de modificado del fichero
         LbFechaFicheroCodigos.Text = "Fecha Modificado: " & FechaModificacion(ficheroCodigos).ToString

@@ -305,7 +305,7 @@ Partial Class Principal
         '
         Me.ComboBoxHour.Anchor = System.Windows.Forms.AnchorStyles.Top
         Me.ComboBoxHour.FormattingEnabled = True
-        Me.ComboBoxHour.Items.AddRange(New Object() {"00", "01", "02", "03", "04", "05", "06", "07", "08", "09", "10", "11", "12", "13", "14", "15", "16", "17", "18", "19", "20", "21", "22", "23", "24"})
+        Me.ComboBoxHour.Items.AddRange(New Object() {"00", "01", "02", "03", "04", "05", "06", "07", "08", "09", "10", "11", "12", "13", "14", "15", "16", "17", "18", "19", "20", "21", "22", "23"})
         Me.ComboBoxHour.Location = New System.Drawing.Point(158, 268)
         Me.ComboBoxHour.Name = "ComboBoxHour"
         Me.ComboBoxHour.Size = New System.Drawing.Size(39, 21)

@@ -50,8 +50,8 @@ Public Class ProgramaRR
         If enlace = "USB" Then
             Esperar(Function() P.SelPuertoMenu.Items.Contains(EquipoSimulado.Puerto))
             En(Sub()
-                   ' El programa no separa dos tramas leídas juntas: el sondeo de Timer2 se espacia
-                   ' para que sus respuestas no se junten con las de cada trabajo
+                   ' El sondeo de Timer2 se espacia para que las tramas de cada trabajo vayan
+                   ' solas por la línea
                    P.Timer2.Interval = 60000
                    P.SelPuertoMenu.SelectedItem = EquipoSimulado.Puerto
                    P.ConectarUSBMenu.PerformClick()

@@ -84,6 +84,11 @@ Public Class EquipoTests
         Prog.Conectar("IP")
         Try
             Descargar("IP", 2)
+            ' Al cancelar no se escribe nada, tampoco con el nombre que sugiere el diálogo
+            Dim sugerido As String = Path.Combine(Directory.GetCurrentDirectory(), "15032024_" & ProgramaRR.IdInicial.PadRight(16))
+            File.Delete(sugerido)
+            Prog.ConDialogoFichero(Sub() Prog.P.GenerarArchivoMenu.PerformClick(), ruta, False)
+            Assert.False(File.Exists(sugerido))
             Prog.ConDialogoFichero(Sub() Prog.P.GenerarArchivoMenu.PerformClick(), ruta)
         Finally
             Prog.Desconectar()
@@ -164,6 +169,9 @@ Public Class EquipoTests
                         Prog.P.btPedirParametro.PerformClick()
                     End Sub)
             Prog.Esperar(Function() Prog.P.txtValorParametro.Text = "1000")
+            ' Un id que no cabe en un byte: se avisa y no se envía nada
+            Prog.PulsarConNumeroFueraDeByte(Prog.P.txtIdParametro, Prog.P.btPedirParametro, Prog.P.btModificarParametro)
+            Assert.Equal(0, Prog.Equipo.Salida().Count(Function(l) l.Contains(" recibe: AA 00 06 07 2C") Or l.Contains(" recibe: AA 00 08 08 2C")))
         Finally
             Prog.Desconectar()
             Prog.Equipo.Reiniciar()
@@ -176,19 +184,35 @@ Public Class EquipoTests
     Public Sub LeerElIdYEscribirElElegido(enlace As String)
         Prog.Conectar(enlace)
         Try
+            Dim pedidos As Integer = Prog.Equipo.Recibidas("AA 00 05 05 AA", ProgramaRR.Linea(enlace))
             Prog.En(Sub()
                         Prog.P.CodigosIdMenu.PerformClick()
                         Prog.P.txtIdRegDat.Text = ""
                         Prog.P.btPedirID.PerformClick()
                     End Sub)
             Prog.Esperar(Function() Prog.P.txtIdRegDat.Text = ProgramaRR.IdInicial.PadRight(16))
+            ' La petición lleva sus cinco bytes, con el checksum en el quinto
+            Assert.Equal(pedidos + 1, Prog.Equipo.Recibidas("AA 00 05 05 AA", ProgramaRR.Linea(enlace)))
             Prog.En(Sub()
                         Prog.P.ComboBoxSerie.SelectedItem = "1002"
                         Prog.P.btModificarID.PerformClick()
                     End Sub)
             Prog.EsperarMensaje("ID Modificado Correctamente")
             Prog.En(Sub() Assert.Equal("Conectado con : 1002-Linea 2    ", Prog.P.EstadoMenu.Text))
+            ' Sin ID elegido no se envía nada; uno de menos de ocho caracteres va con espacios
+            ' hasta los dieciséis
+            Prog.En(Sub()
+                        Prog.P.ComboBoxSerie.SelectedIndex = -1
+                        Prog.P.btModificarID.PerformClick()
+                        Variables.MiTablaIDs.Rows(1)(1) = "L2"
+                        Prog.P.ComboBoxSerie.SelectedItem = "1002"
+                        Prog.P.btModificarID.PerformClick()
+                    End Sub)
+            Prog.EsperarMensaje("ID Modificado Correctamente")
+            Prog.En(Sub() Assert.Equal("Conectado con : 1002-L2         ", Prog.P.EstadoMenu.Text))
+            Assert.Equal(2, Prog.Equipo.Recibidas("AA 00 15 06", ProgramaRR.Linea(enlace)))
         Finally
+            Prog.En(Sub() Variables.MiTablaIDs.Rows(1)(1) = "Linea 2")
             Prog.Desconectar()
             Prog.Equipo.Reiniciar()
         End Try
@@ -264,7 +288,14 @@ Public Class EquipoTests
     <Fact>
     Public Sub ActualizarFirmwareArrancaElCargador()
         Prog.Conectar("USB")
-        Prog.En(Sub() Prog.P.ActualizarFirmwareMenu.PerformClick())
+        ' El cargador está junto al programa aunque la carpeta actual sea otra
+        Dim carpeta As String = Directory.GetCurrentDirectory()
+        Directory.SetCurrentDirectory(Path.GetTempPath())
+        Try
+            Prog.En(Sub() Prog.P.ActualizarFirmwareMenu.PerformClick())
+        Finally
+            Directory.SetCurrentDirectory(carpeta)
+        End Try
         Prog.En(Sub() Assert.Equal("Desconectado", Prog.P.EstadoMenu.Text))
         Prog.EsperarProceso("SelnezaBootloader.exe").Kill()
         Prog.Esperar(Function() Prog.Equipo.Recibidas("AA 00 05 0B") = 1)

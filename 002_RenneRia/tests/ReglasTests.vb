@@ -29,20 +29,33 @@ Public Class ReglasTests
         Prog.En(Sub() Assert.StartsWith("Alarma posición EEPROM dañada", Prog.P.txtAlarmas.Text))
     End Sub
 
+    ''' <summary>Escribe desde el lado del equipo, en tantas veces como partes, con la línea callada entre medias.</summary>
+    Private Sub EscribirEnLaLinea(ParamArray partes As Byte()())
+        Using linea As New FileStream("/tmp/equipo_tty", FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
+            For Each parte In partes
+                linea.Write(parte, 0, parte.Length)
+                linea.Flush()
+                Threading.Thread.Sleep(300)
+            Next
+        End Using
+    End Sub
+
     <Fact>
-    Public Sub UnaTramaPartidaEnDosLecturasSeJunta()
+    Public Sub UnaTramaPartidaSeJuntaYDosJuntasSeSeparan()
         Prog.Conectar("USB")
         Try
             Prog.En(Sub() Prog.P.txtAlarmas.Text = "")
-            ' Se escribe desde el lado del equipo en dos veces, con la línea callada entre medias
-            Using linea As New FileStream("/tmp/equipo_tty", FileMode.Open, FileAccess.Write, FileShare.ReadWrite)
-                linea.Write(Alarmas, 0, 3)
-                linea.Flush()
-                Threading.Thread.Sleep(300)
-                linea.Write(Alarmas, 3, 4)
-                linea.Flush()
-            End Using
+            EscribirEnLaLinea(Alarmas.Take(3).ToArray(), Alarmas.Skip(3).ToArray())
             Prog.Esperar(Function() Prog.P.txtAlarmas.Lines.Length = 5)
+            ' En tres partes
+            Prog.En(Sub() Prog.P.txtAlarmas.Text = "")
+            EscribirEnLaLinea(Alarmas.Take(2).ToArray(), Alarmas.Skip(2).Take(2).ToArray(), Alarmas.Skip(4).ToArray())
+            Prog.Esperar(Function() Prog.P.txtAlarmas.Lines.Length = 5)
+            ' Dos respuestas en una sola lectura: un parámetro (el 9 vale 500) y las alarmas
+            Prog.En(Sub() Prog.P.txtAlarmas.Text = "")
+            EscribirEnLaLinea(New Byte() {&H55, 0, 8, &H87, 9, 1, &HF4, &H55 Xor 8 Xor &H87 Xor 9 Xor 1 Xor &HF4}.Concat(Alarmas).ToArray())
+            Prog.Esperar(Function() Prog.P.txtAlarmas.Lines.Length = 5)
+            Prog.En(Sub() Assert.Equal("9 500", Prog.P.txtIdParametro.Text & " " & Prog.P.txtValorParametro.Text))
         Finally
             Prog.Desconectar()
         End Try
