@@ -180,8 +180,9 @@ Partial Public Class Principal
         MiDialogo.CheckFileExists = False
         MiDialogo.OverwritePrompt = True
         MiDialogo.Title = "Guardar Datos en Fichero"
-        ' DataGrid2 must have at least one row, otherwise Item(0, 0) throws before the dialog
-        ' opens. Slashes are removed because they are not allowed in file names.
+        ' With no data row in DataGrid2 (only its entry row, or none) there is nothing to save.
+        ' Slashes are removed because they are not allowed in file names.
+        If DataGrid2.RowCount < 2 Then Exit Sub
         MiDialogo.FileName = Replace(DataGrid2.Item(0, 0).Value.ToString, "/", "") & "_SELNEZA" & txtIdTren.Text
 
 

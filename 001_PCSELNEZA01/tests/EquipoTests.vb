@@ -88,6 +88,8 @@ Public Class EquipoTests
             Prog.Equipo.EsperarRespuesta("AA 00 06 02")
             Prog.Descargar(Sub() Prog.P.PedirDatosSelnezaMenu.PerformClick(), 1)
             Prog.En(Sub() Assert.Equal(0, Variables.MiTablaTemp2.Rows.Count))
+            ' Sin registros no hay fichero que generar (ni error)
+            Prog.En(Sub() Prog.P.GenerarArchivoMenu.PerformClick())
             Prog.En(Sub()
                         Prog.P.ConfigurarParametrosMenu.PerformClick()
                         Prog.P.btBorrarEEPROM.PerformClick()

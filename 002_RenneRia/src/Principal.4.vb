@@ -563,8 +563,9 @@ Partial Public Class Principal
         saveFD.OverwritePrompt = True
         saveFD.Title = "Guardar Datos en Fichero"
         ' The suggested name is the first row's date with "/" removed, then "_" and the id. For
-        ' example, "05/03/2024" and "AB1" give "05032024_AB1". DataGrid2 must have at least one
-        ' row or this throws.
+        ' example, "05/03/2024" and "AB1" give "05032024_AB1". With no data row in DataGrid2 (only
+        ' its entry row, or none) there is nothing to save.
+        If DataGrid2.RowCount < 2 Then Return
         saveFD.FileName = Replace(DataGrid2.Item(0, 0).Value.ToString, "/", "") & "_" & txtIdRegDat.Text
 
         'Mostramos el dialogo; al cancelar, FileName sigue con el nombre sugerido

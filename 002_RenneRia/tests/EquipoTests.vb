@@ -113,6 +113,8 @@ Public Class EquipoTests
             Prog.En(Sub() Prog.P.BorrarDatosRegistradorMenu.PerformClick())
             Prog.Equipo.EsperarRespuesta("AA 00 05 02", 1, ProgramaRR.Linea(enlace))
             Descargar(enlace, 1)
+            ' Sin registros no hay fichero que generar (ni error)
+            Prog.En(Sub() Prog.P.GenerarArchivoMenu.PerformClick())
             Prog.En(Sub()
                         Assert.Equal(0, Variables.MiTablaTemp2.Rows.Count)
                         Prog.P.ConfigurarParametrosMenu.PerformClick()
