@@ -149,7 +149,7 @@ Public Class EquipoTests
             Prog.Esperar(Function() Prog.P.txtIdParametro.Text = "4" AndAlso Prog.P.txtValorParametro.Text = "0")
             ' Un id que no cabe en un byte: se avisa y no se envía nada
             Prog.PulsarConNumeroFueraDeByte(Prog.P.txtIdParametro, Prog.P.btPedirParametro, Prog.P.btModificarParametro)
-            Assert.Equal(0, Prog.Equipo.Salida().Count(Function(l) l.StartsWith("serie recibe: AA 00 06 07 2C") Or l.StartsWith("serie recibe: AA 00 08 08 2C")))
+            Assert.Equal(0, Prog.Equipo.Recibidas("AA 00 06 07 2C") + Prog.Equipo.Recibidas("AA 00 08 08 2C"))
         Finally
             Prog.Desconectar()
         End Try

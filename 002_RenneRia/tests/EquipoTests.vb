@@ -173,7 +173,7 @@ Public Class EquipoTests
             Prog.Esperar(Function() Prog.P.txtValorParametro.Text = "1000")
             ' Un id que no cabe en un byte: se avisa y no se envía nada
             Prog.PulsarConNumeroFueraDeByte(Prog.P.txtIdParametro, Prog.P.btPedirParametro, Prog.P.btModificarParametro)
-            Assert.Equal(0, Prog.Equipo.Salida().Count(Function(l) l.Contains(" recibe: AA 00 06 07 2C") Or l.Contains(" recibe: AA 00 08 08 2C")))
+            Assert.Equal(0, Prog.Equipo.Recibidas("AA 00 06 07 2C", ProgramaRR.Linea(enlace)) + Prog.Equipo.Recibidas("AA 00 08 08 2C", ProgramaRR.Linea(enlace)))
         Finally
             Prog.Desconectar()
             Prog.Equipo.Reiniciar()
