@@ -217,7 +217,6 @@ Partial Public Class Principal
         Dim AmarilloNum As Integer
         Dim j As Integer
         Dim puls As Integer
-        Dim cont As Integer
         Dim Entrada As Integer
         Dim Valor As Integer
 
@@ -228,7 +227,6 @@ Partial Public Class Principal
         Grafico.Visible = True
 
         ' Creamos un objeto PointPairList
-        Dim list As New PointPairList()
         Dim list1 As New PointPairList()
 
         ' Se carga la fecha
@@ -241,7 +239,7 @@ Partial Public Class Principal
         'Variable para guardar temporalmente la fila del grid
         Dim FechaTemp As String
 
-        Dim ArrayHolaMundo As String()
+        Dim EtiquetasColor As String()
 
         ' Vaciamos el grafico anterior
         myPane = zgc.GraphPane
@@ -308,7 +306,6 @@ Partial Public Class Principal
 
                 ' Meter el valor en la grafica
                 list1.Add(CDbl(Fech), puls)
-                cont += 1
                 ' NumTotalEventos is the denominator in the pie labels.
                 NumTotalEventos += 1
             End If
@@ -330,7 +327,7 @@ Partial Public Class Principal
 
         'Pulsaciones numerica
         If tipo = 1 Then
-            Dim myCurve1 As BarItem = myPane.AddBar("Pulsaciones", list1, Color.DarkRed)
+            myPane.AddBar("Pulsaciones", list1, Color.DarkRed)
         End If
 
         If tipo = 1 Or tipo = 0 Then
@@ -373,13 +370,13 @@ Partial Public Class Principal
             myPane.YAxis.Scale.Max = 4.5
 
             ' Se carga el Array con los valores para el eje Y2
-            ArrayHolaMundo = New String(4) {"Sin Color", "Verde", "Amarillo", "Rojo", "Blanco"}
+            EtiquetasColor = New String(4) {"Sin Color", "Verde", "Amarillo", "Rojo", "Blanco"}
 
             ' Side axis def uses the TextLabels field of Scale object
             myPane.Y2Axis.Title.Text = "Color Pulsador"
             myPane.Y2Axis.Type = AxisType.Text
             myPane.Y2Axis.IsVisible = True
-            myPane.Y2Axis.Scale.TextLabels = ArrayHolaMundo
+            myPane.Y2Axis.Scale.TextLabels = EtiquetasColor
             myPane.Y2Axis.MajorGrid.IsVisible = True
 
             myPane.XAxis.IsVisible = True
@@ -398,13 +395,11 @@ Partial Public Class Principal
 
         If tipo = 2 Then
             ' Pulsadores en circulo
-            Dim Tarta1 As PieItem = myPane.AddPieSlice(VerdeNum, Color.Green, 0, "Pulsador Verde " & VerdeNum.ToString & "/" & NumTotalEventos.ToString)
-            Dim Tarta2 As PieItem = myPane.AddPieSlice(AmarilloNum, Color.Yellow, 0, "Pulsador Amarillo " & AmarilloNum.ToString & "/" & NumTotalEventos.ToString)
-            Dim Tarta3 As PieItem = myPane.AddPieSlice(RojoNum, Color.Red, 0, "Pulsador Rojo " & RojoNum.ToString & "/" & NumTotalEventos.ToString)
-            Dim Tarta4 As PieItem = myPane.AddPieSlice(BlancoNum, Color.White, 0, "Pulsador Blanco " & BlancoNum.ToString & "/" & NumTotalEventos.ToString)
-            Dim Tarta5 As PieItem = myPane.AddPieSlice(ApagadoNum, Color.Gray, 0, "Pulsador Apagado " & ApagadoNum.ToString & "/" & NumTotalEventos.ToString)
-
-            Dim c As CurveList = myPane.CurveList
+            myPane.AddPieSlice(VerdeNum, Color.Green, 0, "Pulsador Verde " & VerdeNum.ToString & "/" & NumTotalEventos.ToString)
+            myPane.AddPieSlice(AmarilloNum, Color.Yellow, 0, "Pulsador Amarillo " & AmarilloNum.ToString & "/" & NumTotalEventos.ToString)
+            myPane.AddPieSlice(RojoNum, Color.Red, 0, "Pulsador Rojo " & RojoNum.ToString & "/" & NumTotalEventos.ToString)
+            myPane.AddPieSlice(BlancoNum, Color.White, 0, "Pulsador Blanco " & BlancoNum.ToString & "/" & NumTotalEventos.ToString)
+            myPane.AddPieSlice(ApagadoNum, Color.Gray, 0, "Pulsador Apagado " & ApagadoNum.ToString & "/" & NumTotalEventos.ToString)
 
             'Invisibles los ejes XAxis y YAxis
             myPane.XAxis.IsVisible = False

@@ -1,5 +1,4 @@
 Imports System.IO.Ports
-Imports PC_SELNEZA01.Utiles
 Imports ZedGraph
 Imports System.Math
 Imports System.Windows
@@ -17,8 +16,6 @@ Partial Public Class Principal
     ''' </summary>
     Private Sub CreateGraphLine(ByVal zgc As ZedGraphControl, ByVal tabla As DataTable, ByVal tipo As Integer)
         Grafico.Visible = True
-        Dim k As Integer = 0
-        Dim Cantidad_Grafico As Integer
         myPane = zgc.GraphPane
         ' Clearing the curves makes each call replace the previous chart instead of adding to it.
         zgc.GraphPane.CurveList.Clear()
@@ -58,15 +55,14 @@ Partial Public Class Principal
         Dim puntosP4Verde As PointPairList = New PointPairList
         Dim puntosP4Blanco As PointPairList = New PointPairList
         Dim puntosByPass As PointPairList = New PointPairList
-        Dim colorcito As DateTime
 
         Dim rango1 As LineItem
 
         Dim fecha, fechaZoom As DateTime
         fecha = New DateTime(2012, 1, 1, 0, 0, 0, 0)
-        Dim input, estado, caso As Integer
+        Dim estado, caso As Integer
         Dim dataRow() As DataRow
-        Dim radioPlomo As String
+        Dim fechaTexto As String
         Dim x As XDate
         Dim i As Integer
 
@@ -82,12 +78,11 @@ Partial Public Class Principal
             Dim y, j As Integer
 
             ' Columns are read by position: 0 timestamp, 1 input, 2 estado, 3 caso.
-            radioPlomo = dataRow(i)(0).ToString
+            fechaTexto = dataRow(i)(0).ToString
             ' Commas in the stored timestamp become dots before parsing. Convert.ToDateTime parses
             ' with the current culture, so the accepted text depends on it.
-            radioPlomo = radioPlomo.Replace(",", ".")
-            fecha = Convert.ToDateTime(radioPlomo)
-            input = dataRow(i)(1)
+            fechaTexto = fechaTexto.Replace(",", ".")
+            fecha = Convert.ToDateTime(fechaTexto)
             estado = dataRow(i)(2)
             caso = dataRow(i)(3)
             ' XDate turns the timestamp into a double that keeps milliseconds, which is the value
@@ -105,8 +100,6 @@ Partial Public Class Principal
             ' stays flat from the previous event until t.
             puntosRele.Add(fecha_double, j)
             puntosRele.Add(igraficar, y)
-            Cantidad_Grafico = Cantidad_Grafico + 1
-            k = k + 1
         Next i
         Dim rango8 As LineItem
         rango8 = myPane.AddCurve("Rele", puntosRele, ColorLine1Grafic, SymbolType.Circle)
@@ -122,10 +115,9 @@ Partial Public Class Principal
             Dim igraficar, fecha_double As Double
             Dim y, j As Integer
 
-            radioPlomo = dataRow(i)(0).ToString
-            radioPlomo = radioPlomo.Replace(",", ".")
-            fecha = Convert.ToDateTime(radioPlomo)
-            input = dataRow(i)(1)
+            fechaTexto = dataRow(i)(0).ToString
+            fechaTexto = fechaTexto.Replace(",", ".")
+            fecha = Convert.ToDateTime(fechaTexto)
             estado = dataRow(i)(2)
             caso = dataRow(i)(3)
             x = New XDate(fecha.Year, fecha.Month, fecha.Day, fecha.Hour, fecha.Minute, fecha.Second, fecha.Millisecond)
@@ -158,8 +150,6 @@ Partial Public Class Principal
 
             puntosP1.Add(fecha_double, j)
             puntosP1.Add(igraficar, y)
-            Cantidad_Grafico = Cantidad_Grafico + 1
-            k = k + 1
         Next i
         Dim rangoP1Verde As LineItem
         ' An empty label keeps the marker curves out of the legend, so only the step lines are
@@ -195,10 +185,9 @@ Partial Public Class Principal
             Dim igraficar, fecha_double As Double
             Dim y, j As Integer
 
-            radioPlomo = dataRow(i)(0).ToString
-            radioPlomo = radioPlomo.Replace(",", ".")
-            fecha = Convert.ToDateTime(radioPlomo)
-            input = dataRow(i)(1)
+            fechaTexto = dataRow(i)(0).ToString
+            fechaTexto = fechaTexto.Replace(",", ".")
+            fecha = Convert.ToDateTime(fechaTexto)
             estado = dataRow(i)(2)
             caso = dataRow(i)(3)
             x = New XDate(fecha.Year, fecha.Month, fecha.Day, fecha.Hour, fecha.Minute, fecha.Second, fecha.Millisecond)
@@ -225,8 +214,6 @@ Partial Public Class Principal
 
             puntosP2.Add(fecha_double, j)
             puntosP2.Add(igraficar, y)
-            Cantidad_Grafico = Cantidad_Grafico + 1
-            k = k + 1
         Next i
         Dim rangoP2Verde As LineItem
         rangoP2Verde = myPane.AddCurve("", puntosP2Verde, Color.Black, SymbolType.Circle)
@@ -262,10 +249,9 @@ Partial Public Class Principal
             Dim igraficar, fecha_double As Double
             Dim y, j As Integer
 
-            radioPlomo = dataRow(i)(0).ToString
-            radioPlomo = radioPlomo.Replace(",", ".")
-            fecha = Convert.ToDateTime(radioPlomo)
-            input = dataRow(i)(1)
+            fechaTexto = dataRow(i)(0).ToString
+            fechaTexto = fechaTexto.Replace(",", ".")
+            fecha = Convert.ToDateTime(fechaTexto)
             estado = dataRow(i)(2)
             caso = dataRow(i)(3)
             x = New XDate(fecha.Year, fecha.Month, fecha.Day, fecha.Hour, fecha.Minute, fecha.Second, fecha.Millisecond)
@@ -292,8 +278,6 @@ Partial Public Class Principal
 
             puntosP3.Add(fecha_double, j)
             puntosP3.Add(igraficar, y)
-            Cantidad_Grafico = Cantidad_Grafico + 1
-            k = k + 1
         Next i
         Dim rangoP3Verde As LineItem
         rangoP3Verde = myPane.AddCurve("", puntosP3Verde, Color.Black, SymbolType.Circle)
@@ -329,10 +313,9 @@ Partial Public Class Principal
             Dim igraficar, fecha_double As Double
             Dim y, j As Integer
 
-            radioPlomo = dataRow(i)(0).ToString
-            radioPlomo = radioPlomo.Replace(",", ".")
-            fecha = Convert.ToDateTime(radioPlomo)
-            input = dataRow(i)(1)
+            fechaTexto = dataRow(i)(0).ToString
+            fechaTexto = fechaTexto.Replace(",", ".")
+            fecha = Convert.ToDateTime(fechaTexto)
             estado = dataRow(i)(2)
             caso = dataRow(i)(3)
             x = New XDate(fecha.Year, fecha.Month, fecha.Day, fecha.Hour, fecha.Minute, fecha.Second, fecha.Millisecond)
@@ -355,8 +338,6 @@ Partial Public Class Principal
 
             puntosP4.Add(fecha_double, j)
             puntosP4.Add(igraficar, y)
-            Cantidad_Grafico = Cantidad_Grafico + 1
-            k = k + 1
         Next i
         Dim rangoP4Verde As LineItem
         rangoP4Verde = myPane.AddCurve("", puntosP4Verde, Color.Black, SymbolType.Circle)
@@ -385,10 +366,9 @@ Partial Public Class Principal
             Dim igraficar, fecha_double As Double
             Dim y, j As Integer
 
-            radioPlomo = dataRow(i)(0).ToString
-            radioPlomo = radioPlomo.Replace(",", ".")
-            fecha = Convert.ToDateTime(radioPlomo)
-            input = dataRow(i)(1)
+            fechaTexto = dataRow(i)(0).ToString
+            fechaTexto = fechaTexto.Replace(",", ".")
+            fecha = Convert.ToDateTime(fechaTexto)
             estado = dataRow(i)(2)
             caso = dataRow(i)(3)
             x = New XDate(fecha.Year, fecha.Month, fecha.Day, fecha.Hour, fecha.Minute, fecha.Second, fecha.Millisecond)
@@ -400,8 +380,6 @@ Partial Public Class Principal
             y = estado + 15
             puntosByPass.Add(fecha_double, j)
             puntosByPass.Add(igraficar, y)
-            Cantidad_Grafico = Cantidad_Grafico + 1
-            k = k + 1
         Next i
         Dim rango5 As LineItem
         rango5 = myPane.AddCurve("ByPass", puntosByPass, ColorLine6Grafic, SymbolType.Circle)
@@ -430,23 +408,20 @@ Partial Public Class Principal
         myPane.XAxis.Scale.FontSpec.Size = 10
         ' Tick labels have two lines: the date above and the time to tenths of a second below.
         myPane.XAxis.Scale.Format = "dd/MM/yy" & ControlChars.NewLine & "HH:mm:ss.f"
-        fechaZoom = New DateTime(2012, 1, 1, 0, 0, 0, 0)
         ' The visible range runs from one hour before the first table row to one hour after the
         ' last, so it relies on the rows being in time order. Seconds are kept here but
         ' milliseconds are dropped. For example, rows from 10:15:30.250 to 12:40:05 give a range
         ' of 09:15:30 to 13:40:05.
-        radioPlomo = tabla.Rows(0)(0).ToString
-        radioPlomo = radioPlomo.Replace(",", ".")
-        colorcito = Convert.ToDateTime(radioPlomo)
-        fechaZoom = colorcito.AddHours(-1)
-        fecha = Convert.ToDateTime(radioPlomo)
+        fechaTexto = tabla.Rows(0)(0).ToString
+        fechaTexto = fechaTexto.Replace(",", ".")
+        fecha = Convert.ToDateTime(fechaTexto)
+        fechaZoom = fecha.AddHours(-1)
         myPane.XAxis.Scale.Min = New XDate(fechaZoom.Year, fechaZoom.Month, fechaZoom.Day, _
             fechaZoom.Hour, fechaZoom.Minute, fechaZoom.Second)
-        radioPlomo = tabla.Rows(tabla.Rows.Count - 1)(0).ToString
-        radioPlomo = radioPlomo.Replace(",", ".")
-        colorcito = Convert.ToDateTime(radioPlomo)
-        fechaZoom = colorcito.AddHours(1)
-        fecha = Convert.ToDateTime(radioPlomo)
+        fechaTexto = tabla.Rows(tabla.Rows.Count - 1)(0).ToString
+        fechaTexto = fechaTexto.Replace(",", ".")
+        fecha = Convert.ToDateTime(fechaTexto)
+        fechaZoom = fecha.AddHours(1)
         myPane.XAxis.Scale.Max = New XDate(fechaZoom.Year, fechaZoom.Month, fechaZoom.Day, _
             fechaZoom.Hour, fechaZoom.Minute, fechaZoom.Second)
 
@@ -491,7 +466,6 @@ Partial Public Class Principal
     ''' </summary>
     Private Sub CreateGraphCircle(ByVal zgc As ZedGraphControl, ByVal tabla As DataTable, ByVal tipo As Integer)
         Grafico.Visible = True
-        Dim k As Integer = 0
         myPane = zgc.GraphPane
         zgc.GraphPane.CurveList.Clear()
         zgc.IsShowVScrollBar = False
@@ -509,11 +483,8 @@ Partial Public Class Principal
         ' Deshabilitamos la propiedad EnableVZoom
         zgc.IsEnableVZoom = False
 
-        ' Inicializamos el Objeto PointPairList con sus Correspondientes Nombres
-        Dim puntosPulsador As PointPairList = New PointPairList
-        Dim j, Pulsador1, Pulsador2, Pulsador3, Pulsador4 As Integer
-        Dim pulsadoresVerde, pulsadoresAmarillo, pulsadoresRojo, pulsadoresBlanco, pulsadoresApagado As PieItem
-        Dim input, estado, caso As Integer
+        Dim VerdeNum, ApagadoNum, AmarilloNum, RojoNum, BlancoNum, NumTotalEventos As Integer
+        Dim estado, caso As Integer
         Dim dataRow() As DataRow
         Dim filter As String
         Dim recorrer As Integer
@@ -525,38 +496,36 @@ Partial Public Class Principal
         dataRow = tabla.Select(filter)
         For recorrer = 0 To dataRow.Length - 1
 
-            input = dataRow(recorrer)(1)
             estado = dataRow(recorrer)(2)
             caso = dataRow(recorrer)(3)
             If estado = 1 Then
                 ' caso 0 counts toward the grey "Apagado" slice, 1 toward green, 2 yellow, 3 red
-                ' and 4 white. Every press increments k, including caso values outside 0 to 4.
+                ' and 4 white. Every press increments NumTotalEventos, including caso values outside 0 to 4.
                 If caso = 0 Then
-                    Pulsador1 = Pulsador1 + 1
+                    ApagadoNum = ApagadoNum + 1
                 End If
                 If caso = 1 Then
-                    j = j + 1
+                    VerdeNum = VerdeNum + 1
                 End If
                 If caso = 2 Then
-                    Pulsador2 = Pulsador2 + 1
+                    AmarilloNum = AmarilloNum + 1
                 End If
                 If caso = 3 Then
-                    Pulsador3 = Pulsador3 + 1
+                    RojoNum = RojoNum + 1
                 End If
                 If caso = 4 Then
-                    Pulsador4 = Pulsador4 + 1
+                    BlancoNum = BlancoNum + 1
                 End If
-                k = k + 1
+                NumTotalEventos = NumTotalEventos + 1
             End If
         Next recorrer
-        ' Every label shows its count over k, for example "Pulsador Rojo 3/12". Slices are added
+        ' Every label shows its count over NumTotalEventos, for example "Pulsador Rojo 3/12". Slices are added
         ' even when their count is 0, and with no presses every label reads "0/0".
-        pulsadoresVerde = myPane.AddPieSlice(j, Color.Green, 0, "Pulsador Verde " + j.ToString + "/" + k.ToString)
-        pulsadoresAmarillo = myPane.AddPieSlice(Pulsador2, Color.Yellow, 0, "Pulsador Amarillo " + Pulsador2.ToString + "/" + k.ToString)
-        pulsadoresRojo = myPane.AddPieSlice(Pulsador3, Color.Red, 0, "Pulsador Rojo " + Pulsador3.ToString + "/" + k.ToString)
-        pulsadoresBlanco = myPane.AddPieSlice(Pulsador4, Color.White, 0, "Pulsador Blanco " + Pulsador4.ToString + "/" + k.ToString)
-        pulsadoresApagado = myPane.AddPieSlice(Pulsador1, Color.Gray, 0, "Pulsador Apagado " + Pulsador1.ToString + "/" + k.ToString)
-        Dim curvelist1 As CurveList = myPane.CurveList
+        myPane.AddPieSlice(VerdeNum, Color.Green, 0, "Pulsador Verde " + VerdeNum.ToString + "/" + NumTotalEventos.ToString)
+        myPane.AddPieSlice(AmarilloNum, Color.Yellow, 0, "Pulsador Amarillo " + AmarilloNum.ToString + "/" + NumTotalEventos.ToString)
+        myPane.AddPieSlice(RojoNum, Color.Red, 0, "Pulsador Rojo " + RojoNum.ToString + "/" + NumTotalEventos.ToString)
+        myPane.AddPieSlice(BlancoNum, Color.White, 0, "Pulsador Blanco " + BlancoNum.ToString + "/" + NumTotalEventos.ToString)
+        myPane.AddPieSlice(ApagadoNum, Color.Gray, 0, "Pulsador Apagado " + ApagadoNum.ToString + "/" + NumTotalEventos.ToString)
 
 
         ' A pie uses no axes, so all four are hidden.

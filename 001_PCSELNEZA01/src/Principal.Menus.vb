@@ -208,13 +208,9 @@ Partial Public Class Principal
     End Sub
     Private Sub actualizargrid_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles actualizargrid.Click
 
-        Dim i As Integer
-
         ' The grid binds through DefaultView, so this sort shows in DataGrid2. MiTablaTemp must
         ' have a column named Fecha or this throws.
         MiTablaTemp.DefaultView.Sort = "Fecha"
-
-        i = MiTablaTemp.Rows.Count
 
         DataGrid2.DataSource = Nothing
         DataGrid2.DataSource = MiTablaTemp 'datasource del DataGrid
@@ -333,8 +329,6 @@ Partial Public Class Principal
         ' Shell returns without waiting for that process.
         DesconectarMenu_Click(Me, e)
 
-        Dim sCurrDir As String
-        sCurrDir = CurDir()
         ' The bootloader is looked for beside the program, like the CSV and help files: CurDir is
         ' the process working directory, which can differ from Application.StartupPath.
         Shell(Application.StartupPath & "\" & "SelnezaBootloader.exe", AppWinStyle.NormalFocus)
@@ -527,7 +521,6 @@ Partial Public Class Principal
     End Sub
 
     Private Sub Timer2_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer2.Tick
-        Dim a As Integer
 
         ' Contador de poling
         '***********************************************
@@ -563,10 +556,8 @@ Partial Public Class Principal
                     DesconectarMenu_Click(Me, e)
                     Timer2.Enabled = False
                     Pooling = True
-                    a = 0
 
                 Else
-                    a = 0
                     Pooling = False
                 End If
             End If

@@ -18,7 +18,6 @@ Partial Public Class Principal
         Dim Fila As DataRow
         Dim myStream As StreamReader
 
-        Dim OK As Boolean = False
         'se limpian las tablas
         MiTabla.Clear()
         MiTabla.Rows.Clear()
@@ -91,8 +90,8 @@ Partial Public Class Principal
         ' Only rows are cleared; the four columns of MiTabla2 must already exist.
         MiTabla2.Rows.Clear()
 
-        Dim value As String
-        Dim value2 As String
+        Dim InputCadena As String
+        Dim ValorCadena As String
 
         Dim Fila As DataRow
         Dim FechaDate As DateTime
@@ -111,71 +110,71 @@ Partial Public Class Principal
             '--------------03/08/2010----------------------------------
             '----------Se calculan los 4 colores para un input--------
             '-------------------------------
-            value = "0"
-            value2 = "0"
+            InputCadena = "0"
+            ValorCadena = "0"
 
             ' This reverses the row mapping in AddFilaTabla: row k gives input k \ 2, and value 1
             ' for even k or 0 for odd k. All twelve tests run, so if two code rows hold the same
             ' text the later one wins. A code that matches no row keeps "0"/"0", which cannot be
             ' told apart from input 0 at value 0.
             If (Row2.Item(2) = MiTablaCodigos.Rows(0)(0)) Then
-                value = "0"
-                value2 = "1"
+                InputCadena = "0"
+                ValorCadena = "1"
 
             End If
             If (Row2.Item(2) = MiTablaCodigos.Rows(1)(0)) Then
-                value = "0"
-                value2 = "0"
+                InputCadena = "0"
+                ValorCadena = "0"
 
             End If
             If (Row2.Item(2) = MiTablaCodigos.Rows(2)(0)) Then
-                value = "1"
-                value2 = "1"
+                InputCadena = "1"
+                ValorCadena = "1"
 
             End If
             If (Row2.Item(2) = (MiTablaCodigos.Rows(3)(0))) Then
-                value = "1"
-                value2 = "0"
+                InputCadena = "1"
+                ValorCadena = "0"
 
             End If
             If (Row2.Item(2) = MiTablaCodigos.Rows(4)(0)) Then
-                value = "2"
-                value2 = "1"
+                InputCadena = "2"
+                ValorCadena = "1"
 
             End If
             If (Row2.Item(2) = MiTablaCodigos.Rows(5)(0)) Then
-                value = "2"
-                value2 = "0"
+                InputCadena = "2"
+                ValorCadena = "0"
 
             End If
             If (Row2.Item(2) = MiTablaCodigos.Rows(6)(0)) Then
-                value = "3"
-                value2 = "1"
+                InputCadena = "3"
+                ValorCadena = "1"
 
             End If
             If (Row2.Item(2) = MiTablaCodigos.Rows(7)(0)) Then
-                value = "3"
-                value2 = "0"
+                InputCadena = "3"
+                ValorCadena = "0"
 
             End If
             If (Row2.Item(2) = MiTablaCodigos.Rows(8)(0)) Then
-                value = "4"
-                value2 = "1"
+                InputCadena = "4"
+                ValorCadena = "1"
 
             End If
             If (Row2.Item(2) = MiTablaCodigos.Rows(9)(0)) Then
-                value = "4"
-                value2 = "0"
+                InputCadena = "4"
+                ValorCadena = "0"
 
             End If
             If (Row2.Item(2) = MiTablaCodigos.Rows(10)(0)) Then
-                value = "5"
-                value2 = "1"
+                InputCadena = "5"
+                ValorCadena = "1"
 
             End If
             If (Row2.Item(2) = MiTablaCodigos.Rows(11)(0)) Then
-                value = "5"
-                value2 = "0"
+                InputCadena = "5"
+                ValorCadena = "0"
 
             End If
 
@@ -197,8 +196,8 @@ Partial Public Class Principal
 
 
             Fila.Item(0) = cadenaGrafico
-            Fila.Item(1) = value
-            Fila.Item(2) = value2
+            Fila.Item(1) = InputCadena
+            Fila.Item(2) = ValorCadena
             Fila.Item(3) = ColorCadena
             ' Añadir la fila a la tabla
             MiTabla2.Rows.Add(Fila)
@@ -216,7 +215,6 @@ Partial Public Class Principal
         Dim Fila As DataRow
         Dim myStream As StreamReader
 
-        Dim OK As Boolean = False
         ' InStrRev is 1-based, so used as a 0-based start it skips the last "\". For example
         ' "C:\datos\codigos.txt" gives 9 and then "codigos.txt". A path without "\" gives 0 and
         ' the whole path.
@@ -262,7 +260,6 @@ Partial Public Class Principal
         Dim Fila As DataRow
         Dim myStream As StreamReader
 
-        Dim OK As Boolean = False
         LbNombreFicheroID.Text = "Nombre: " & (RutaCompletaArchivo.Substring(InStrRev(RutaCompletaArchivo, "\")))
         LbFechaFicheroID.Text = "Fecha Modificado: " & FechaModificacion(RutaCompletaArchivo).ToString()
         'se limpian las tablas
@@ -449,7 +446,6 @@ Partial Public Class Principal
         Dim ColorCadena As String
         Dim Fecha As DateTime
         Dim Row As DataRow
-        Dim OK As Boolean = False
         'Añadimos una fila
         Row = MiTablaTemp.NewRow()
 
@@ -489,68 +485,68 @@ Partial Public Class Principal
 
             '---------------03/08/2010--------------------
             '------Calculo de colores--------------
-            Dim ValorCadena As String = ""
+            Dim CodigoCadena As String = ""
             ' The code row is Input * 2 + (1 - Valor). For example Input 2 with Valor 0 reads row
             ' 5. MiTablaCodigos needs at least 12 rows of two columns. An Input outside 0 to 5, or
             ' a Valor other than 0 or 1, leaves both strings empty.
-            Dim InputCadena As String = ""
+            Dim EventoCadena As String = ""
             '------Calculo de colores--------------
             If Input = 0 And Valor = 1 Then
-                ValorCadena = MiTablaCodigos.Rows(0)(0).ToString
-                InputCadena = MiTablaCodigos.Rows(0)(1).ToString
+                CodigoCadena = MiTablaCodigos.Rows(0)(0).ToString
+                EventoCadena = MiTablaCodigos.Rows(0)(1).ToString
             End If
             If Input = 0 And Valor = 0 Then
-                ValorCadena = MiTablaCodigos.Rows(1)(0).ToString
-                InputCadena = MiTablaCodigos.Rows(1)(1).ToString
+                CodigoCadena = MiTablaCodigos.Rows(1)(0).ToString
+                EventoCadena = MiTablaCodigos.Rows(1)(1).ToString
             End If
 
             If Input = 1 And Valor = 1 Then
-                ValorCadena = MiTablaCodigos.Rows(2)(0).ToString
-                InputCadena = MiTablaCodigos.Rows(2)(1).ToString
+                CodigoCadena = MiTablaCodigos.Rows(2)(0).ToString
+                EventoCadena = MiTablaCodigos.Rows(2)(1).ToString
             End If
             If Input = 1 And Valor = 0 Then
-                ValorCadena = MiTablaCodigos.Rows(3)(0).ToString
-                InputCadena = MiTablaCodigos.Rows(3)(1).ToString
+                CodigoCadena = MiTablaCodigos.Rows(3)(0).ToString
+                EventoCadena = MiTablaCodigos.Rows(3)(1).ToString
             End If
 
             If Input = 2 And Valor = 1 Then
-                ValorCadena = MiTablaCodigos.Rows(4)(0).ToString
-                InputCadena = MiTablaCodigos.Rows(4)(1).ToString
+                CodigoCadena = MiTablaCodigos.Rows(4)(0).ToString
+                EventoCadena = MiTablaCodigos.Rows(4)(1).ToString
             End If
             If Input = 2 And Valor = 0 Then
-                ValorCadena = MiTablaCodigos.Rows(5)(0).ToString
-                InputCadena = MiTablaCodigos.Rows(5)(1).ToString
+                CodigoCadena = MiTablaCodigos.Rows(5)(0).ToString
+                EventoCadena = MiTablaCodigos.Rows(5)(1).ToString
             End If
 
             If Input = 3 And Valor = 1 Then
-                ValorCadena = MiTablaCodigos.Rows(6)(0).ToString
-                InputCadena = MiTablaCodigos.Rows(6)(1).ToString
+                CodigoCadena = MiTablaCodigos.Rows(6)(0).ToString
+                EventoCadena = MiTablaCodigos.Rows(6)(1).ToString
             End If
             If Input = 3 And Valor = 0 Then
-                ValorCadena = MiTablaCodigos.Rows(7)(0).ToString
-                InputCadena = MiTablaCodigos.Rows(7)(1).ToString
+                CodigoCadena = MiTablaCodigos.Rows(7)(0).ToString
+                EventoCadena = MiTablaCodigos.Rows(7)(1).ToString
             End If
 
             If Input = 4 And Valor = 1 Then
-                ValorCadena = MiTablaCodigos.Rows(8)(0).ToString
-                InputCadena = MiTablaCodigos.Rows(8)(1).ToString
+                CodigoCadena = MiTablaCodigos.Rows(8)(0).ToString
+                EventoCadena = MiTablaCodigos.Rows(8)(1).ToString
             End If
             If Input = 4 And Valor = 0 Then
-                ValorCadena = MiTablaCodigos.Rows(9)(0).ToString
-                InputCadena = MiTablaCodigos.Rows(9)(1).ToString
+                CodigoCadena = MiTablaCodigos.Rows(9)(0).ToString
+                EventoCadena = MiTablaCodigos.Rows(9)(1).ToString
             End If
             If Input = 5 And Valor = 1 Then
-                ValorCadena = MiTablaCodigos.Rows(10)(0).ToString
-                InputCadena = MiTablaCodigos.Rows(10)(1).ToString
+                CodigoCadena = MiTablaCodigos.Rows(10)(0).ToString
+                EventoCadena = MiTablaCodigos.Rows(10)(1).ToString
             End If
             If Input = 5 And Valor = 0 Then
-                ValorCadena = MiTablaCodigos.Rows(11)(0).ToString
-                InputCadena = MiTablaCodigos.Rows(11)(1).ToString
+                CodigoCadena = MiTablaCodigos.Rows(11)(0).ToString
+                EventoCadena = MiTablaCodigos.Rows(11)(1).ToString
             End If
-            'INPUT 
-            Row.Item(2) = ValorCadena
-            'VALOR
-            Row.Item(3) = InputCadena
+            'CODIGO
+            Row.Item(2) = CodigoCadena
+            'EVENTO
+            Row.Item(3) = EventoCadena
 
             ' These names must match the texts tested in ConstruirDatatableGrafico exactly.
             ColorCadena = "-"

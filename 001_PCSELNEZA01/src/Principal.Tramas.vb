@@ -1,5 +1,4 @@
 Imports System.IO.Ports
-Imports System.Text
 
 Partial Public Class Principal
     Inherits System.Windows.Forms.Form
@@ -27,10 +26,10 @@ Partial Public Class Principal
         Dim hora As Byte
         Dim minut As Byte
         Dim segun As Byte
-        Dim feed As Byte
-        Dim Batt As Byte
-        Dim legionelas As Byte
-        Dim TempMoldeo As Byte
+        Dim decimas As Byte
+        Dim entrada As Byte
+        Dim valor As Byte
+        Dim color As Byte
         Dim P1NO As String
         Dim P2NO As String
         Dim P3NO As String
@@ -110,17 +109,17 @@ Partial Public Class Principal
                     minut = ((buffer(n * 6 + 10) And 7) << 3) + (buffer(n * 6 + 11) >> 5)      'minuto
                     segun = ((buffer(n * 6 + 11) And 31) << 1) + (buffer(n * 6 + 12) >> 7)           'segundos
 
-                    ' Mask 120 (0x78) keeps bits 3 to 6 of byte 4, so feed is 0 to 15. Bit 7 of
-                    ' that byte belongs to the seconds, and its low 3 bits to Batt (0 to 7).
-                    feed = (buffer(n * 6 + 12) And 120) >> 3
-                    Batt = buffer(n * 6 + 12) And 7
+                    ' Mask 120 (0x78) keeps bits 3 to 6 of byte 4, so decimas is 0 to 15. Bit 7 of
+                    ' that byte belongs to the seconds, and its low 3 bits to entrada (0 to 7).
+                    decimas = (buffer(n * 6 + 12) And 120) >> 3
+                    entrada = buffer(n * 6 + 12) And 7
 
                     ' Byte 5 holds a single flag in bit 4 (0 or 1) and a 3-bit value in bits 5 to
                     ' 7 (0 to 7). Bits 0 to 3 are not read.
-                    legionelas = (buffer(n * 6 + 13) And 16) >> 4
-                    TempMoldeo = (buffer(n * 6 + 13) And 224) >> 5
+                    valor = (buffer(n * 6 + 13) And 16) >> 4
+                    color = (buffer(n * 6 + 13) And 224) >> 5
 
-                    AddFilaTabla(Variables.MiTablaTemp, dia, mes, ano, hora, minut, segun, feed, Batt, legionelas, TempMoldeo)
+                    AddFilaTabla(Variables.MiTablaTemp, dia, mes, ano, hora, minut, segun, decimas, entrada, valor, color)
                     '---------------------------------------------------------------------------------------------------------------------
                     '---------------------------------------------------------------------------------------------------------------------
                 Next
@@ -510,7 +509,6 @@ Partial Public Class Principal
         Else
 
             Variables.MiTablaTemp.DefaultView.Sort = "Fecha"               'Ordena nuestra tabla en función de la Fecha
-            Dim ll As Integer = Variables.MiTablaTemp.Rows.Count
 
             ' Clearing DataSource first makes the grid drop its current binding before the new
             ' source is attached.
@@ -855,9 +853,6 @@ Partial Public Class Principal
     '------------------------------------------------------------------------------------------------
     Private Sub BtPedirFecha_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPedirFecha.Click
 
-        Dim RxString As String = "hola"
-
-        Dim cad As New StringBuilder
         ' trama(5) has six elements. The frame is AA 00 05 03 55, and both byte 2 and the count
         ' passed are 5.
         Dim trama(5) As Byte

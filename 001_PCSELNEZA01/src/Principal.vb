@@ -11,7 +11,7 @@ Partial Public Class Principal
 #Region "Puerto Serie"
     'Tarea que comprueba los puertos COM disponibles
     Private Sub UpdateCOMPortList()
-        Dim i, j As Integer
+        Dim i As Integer
         Dim found As Boolean
         i = 0
         found = False
