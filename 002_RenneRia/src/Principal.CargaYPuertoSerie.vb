@@ -223,8 +223,6 @@ Partial Public Class Principal
 
     Private Sub BtPedirFecha_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles BtPedirFecha.Click
 
-        Dim valor As String = "hola"
-        Dim sBuilder As New System.Text.StringBuilder()
         Dim PedirFecha(5) As Byte
 
         PedirFecha(0) = &HAA

@@ -11,8 +11,6 @@ Partial Public Class Principal
     ''' Genera el gráfico de líneas con los eventos de cada entrada
     ''' </summary>
     Private Sub CreateGraphLine(ByVal zgc As ZedGraphControl, ByVal tabla As DataTable, ByVal tipo As Integer)
-        Dim contador As Integer = 0
-
         Grafico.Visible = True
         ' myPane is a form-level field that both chart methods overwrite with the pane of zgc.
         myPane = zgc.GraphPane
@@ -30,26 +28,12 @@ Partial Public Class Principal
         zgc.IsEnableHZoom = True
         zgc.IsEnableVZoom = False
 
-        Dim Data As PointPairList = New PointPairList()
-        Dim Data1 As PointPairList = New PointPairList()
-        Dim Data2 As PointPairList = New PointPairList()
-        Dim Data3 As PointPairList = New PointPairList()
-        Dim Data4 As PointPairList = New PointPairList()
-        Dim Data5 As PointPairList = New PointPairList()
-        Dim Data6 As PointPairList = New PointPairList()
-        Dim Data7 As PointPairList = New PointPairList()
-        Dim Data8 As PointPairList = New PointPairList()
-        Dim Data9 As PointPairList = New PointPairList()
-        Dim Data10 As PointPairList = New PointPairList()
-        Dim Data11 As PointPairList = New PointPairList()
-        Dim Data12 As PointPairList = New PointPairList()
-        Dim Data13 As PointPairList = New PointPairList()
-        Dim Data14 As PointPairList = New PointPairList()
-        Dim Data15 As PointPairList = New PointPairList()
-        Dim Data16 As PointPairList = New PointPairList()
-        Dim Data17 As PointPairList = New PointPairList()
-        Dim Data18 As PointPairList = New PointPairList()
-        Dim Data19 As PointPairList = New PointPairList()
+        Dim puntosRele As PointPairList = New PointPairList()
+        Dim puntosP1 As PointPairList = New PointPairList()
+        Dim puntosP2 As PointPairList = New PointPairList()
+        Dim puntosP3 As PointPairList = New PointPairList()
+        Dim puntosP4 As PointPairList = New PointPairList()
+        Dim puntosByPass As PointPairList = New PointPairList()
 
         Dim Curve As LineItem
 
@@ -64,8 +48,7 @@ Partial Public Class Principal
         Dim tick0 As Double
         Dim tick1 As Double
         Dim tick2 As Double
-        Dim valor1 As Integer
-        Dim valor2 As Integer
+        Dim valor As Integer
 
         'Valor de la señal cuadrada de cada entrada
         Dim valorRele As Integer
@@ -107,8 +90,7 @@ Partial Public Class Principal
             ' read throws, and nothing in this method catches it.
             FechaString = FechaString.Replace(",", ".")
             Fecha = Convert.ToDateTime(FechaString)
-            valor1 = CInt(Filas(NumFila).Item(1))
-            valor2 = CInt(Filas(NumFila).Item(2))
+            valor = CInt(Filas(NumFila).Item(2))
 
 
             ' XDate keeps the milliseconds, so events less than a second apart still land at
@@ -118,25 +100,24 @@ Partial Public Class Principal
             fechaXDate = New XDate(Fecha.Year, Fecha.Month, Fecha.Day, Fecha.Hour, Fecha.Minute, Fecha.Second, Fecha.Millisecond)
             tick0 = fechaXDate
             ' tick2 is the level held after this event, and the level set just below is the
-            ' opposite one, used as the start of the vertical edge. A valor2 other than 0 or 1
+            ' opposite one, used as the start of the vertical edge. A valor other than 0 or 1
             ' leaves that starting level as it was on the previous row, or 0 before the first.
-            tick2 = valor2
+            tick2 = valor
             ' Creamos una señal Cuadrada
-            If valor2 = 0 Then valorRele = 1
-            If valor2 = 1 Then valorRele = 0
+            If valor = 0 Then valorRele = 1
+            If valor = 1 Then valorRele = 0
             ' Both points share the same instant, so the line jumps vertically at the event and
-            ' then runs flat at the second point's value until the next event. With valor2 = 1 the
-            ' points are (t, 0) then (t, 1), leaving the trace high; with valor2 = 0 they are (t,
+            ' then runs flat at the second point's value until the next event. With valor = 1 the
+            ' points are (t, 0) then (t, 1), leaving the trace high; with valor = 0 they are (t,
             ' 1) then (t, 0), leaving it low. Rows must come in time order for the line to step
             ' forward.
-            Data.Add(tick0, valorRele)
-            Data.Add(tick1, tick2)
-            contador += 1
+            puntosRele.Add(tick0, valorRele)
+            puntosRele.Add(tick1, tick2)
         Next NumFila
 
 
         'Creamos la Curva
-        Curve = myPane.AddCurve("Rele", Data, ColorLine1Grafic, SymbolType.Diamond)
+        Curve = myPane.AddCurve("Rele", puntosRele, ColorLine1Grafic, SymbolType.Diamond)
         'Le damos formato a la Curva
         Curve.Line.IsVisible = True
         Curve.Symbol.Fill = New Fill(Color.White)
@@ -159,8 +140,7 @@ Partial Public Class Principal
             FechaString = Filas(NumFila).Item(0).ToString
             FechaString = FechaString.Replace(",", ".")
             Fecha = Convert.ToDateTime(FechaString)
-            valor1 = CInt(Filas(NumFila).Item(1))
-            valor2 = CInt(Filas(NumFila).Item(2))
+            valor = CInt(Filas(NumFila).Item(2))
 
 
             fechaXDate = New XDate(Fecha.Year, Fecha.Month, Fecha.Day, Fecha.Hour, Fecha.Minute, Fecha.Second, Fecha.Millisecond)
@@ -168,19 +148,18 @@ Partial Public Class Principal
             ' Each input has its own band three units apart: relay 0 to 1, Pulsador1 3 to 4,
             ' Pulsador2 6 to 7, Pulsador3 9 to 10, Pulsador4 12 to 13, ByPass 15 to 16. These
             ' offsets, the levels below, the Y range and the Y2 labels must change together.
-            tick2 = valor2 + 3
+            tick2 = valor + 3
             fechaXDate = New XDate(Fecha.Year, Fecha.Month, Fecha.Day, Fecha.Hour, Fecha.Minute, Fecha.Second, Fecha.Millisecond)
             tick0 = fechaXDate
             ' Creamos una señal Cuadrada
-            If valor2 = 0 Then valorPulsador1 = 4
-            If valor2 = 1 Then valorPulsador1 = 3
-            Data1.Add(tick0, valorPulsador1)
-            Data1.Add(tick1, tick2)
-            contador += 1
+            If valor = 0 Then valorPulsador1 = 4
+            If valor = 1 Then valorPulsador1 = 3
+            puntosP1.Add(tick0, valorPulsador1)
+            puntosP1.Add(tick1, tick2)
         Next NumFila
 
         'Creamos la Curva
-        Curve = myPane.AddCurve("Pulsador1", Data1, Variables.ColorLine2Grafic, SymbolType.Diamond)
+        Curve = myPane.AddCurve("Pulsador1", puntosP1, Variables.ColorLine2Grafic, SymbolType.Diamond)
         'Le damos formato a la Curva
         Curve.Line.IsVisible = True
         Curve.Symbol.Fill = New Fill(Color.White)
@@ -202,25 +181,23 @@ Partial Public Class Principal
             FechaString = Filas(NumFila).Item(0).ToString
             FechaString = FechaString.Replace(",", ".")
             Fecha = Convert.ToDateTime(FechaString)
-            valor1 = CInt(Filas(NumFila).Item(1))
-            valor2 = CInt(Filas(NumFila).Item(2))
+            valor = CInt(Filas(NumFila).Item(2))
 
 
             fechaXDate = New XDate(Fecha.Year, Fecha.Month, Fecha.Day, Fecha.Hour, Fecha.Minute, Fecha.Second, Fecha.Millisecond)
             tick1 = fechaXDate
-            tick2 = valor2 + 6
+            tick2 = valor + 6
             fechaXDate = New XDate(Fecha.Year, Fecha.Month, Fecha.Day, Fecha.Hour, Fecha.Minute, Fecha.Second, Fecha.Millisecond)
             tick0 = fechaXDate
             ' Creamos una señal Cuadrada
-            If valor2 = 0 Then valorPulsador2 = 7
-            If valor2 = 1 Then valorPulsador2 = 6
-            Data6.Add(tick0, valorPulsador2)
-            Data6.Add(tick1, tick2)
-            contador += 1
+            If valor = 0 Then valorPulsador2 = 7
+            If valor = 1 Then valorPulsador2 = 6
+            puntosP2.Add(tick0, valorPulsador2)
+            puntosP2.Add(tick1, tick2)
         Next NumFila
 
         'Creamos la Curva
-        Curve = myPane.AddCurve("Pulsador2", Data6, Variables.ColorLine3Grafic, SymbolType.Diamond)
+        Curve = myPane.AddCurve("Pulsador2", puntosP2, Variables.ColorLine3Grafic, SymbolType.Diamond)
         'Le damos formato a la Curva
         Curve.Line.IsVisible = True
         Curve.Symbol.Fill = New Fill(Color.White)
@@ -241,25 +218,23 @@ Partial Public Class Principal
             FechaString = Filas(NumFila).Item(0).ToString
             FechaString = FechaString.Replace(",", ".")
             Fecha = Convert.ToDateTime(FechaString)
-            valor1 = CInt(Filas(NumFila).Item(1))
-            valor2 = CInt(Filas(NumFila).Item(2))
+            valor = CInt(Filas(NumFila).Item(2))
 
 
             fechaXDate = New XDate(Fecha.Year, Fecha.Month, Fecha.Day, Fecha.Hour, Fecha.Minute, Fecha.Second, Fecha.Millisecond)
             tick1 = fechaXDate
-            tick2 = valor2 + 9
+            tick2 = valor + 9
             fechaXDate = New XDate(Fecha.Year, Fecha.Month, Fecha.Day, Fecha.Hour, Fecha.Minute, Fecha.Second, Fecha.Millisecond)
             tick0 = fechaXDate
             ' Creamos una señal Cuadrada
-            If valor2 = 0 Then valorPulsador3 = 10
-            If valor2 = 1 Then valorPulsador3 = 9
-            Data11.Add(tick0, valorPulsador3)
-            Data11.Add(tick1, tick2)
-            contador += 1
+            If valor = 0 Then valorPulsador3 = 10
+            If valor = 1 Then valorPulsador3 = 9
+            puntosP3.Add(tick0, valorPulsador3)
+            puntosP3.Add(tick1, tick2)
         Next NumFila
 
         'Creamos la Curva
-        Curve = myPane.AddCurve("Pulsador3", Data11, Variables.ColorLine4Grafic, SymbolType.Diamond)
+        Curve = myPane.AddCurve("Pulsador3", puntosP3, Variables.ColorLine4Grafic, SymbolType.Diamond)
         'Le damos formato a la Curva
         Curve.Line.IsVisible = True
         Curve.Symbol.Fill = New Fill(Color.White)
@@ -281,25 +256,23 @@ Partial Public Class Principal
             FechaString = Filas(NumFila).Item(0).ToString
             FechaString = FechaString.Replace(",", ".")
             Fecha = Convert.ToDateTime(FechaString)
-            valor1 = CInt(Filas(NumFila).Item(1))
-            valor2 = CInt(Filas(NumFila).Item(2))
+            valor = CInt(Filas(NumFila).Item(2))
 
 
             fechaXDate = New XDate(Fecha.Year, Fecha.Month, Fecha.Day, Fecha.Hour, Fecha.Minute, Fecha.Second, Fecha.Millisecond)
             tick1 = fechaXDate
-            tick2 = valor2 + 12
+            tick2 = valor + 12
             fechaXDate = New XDate(Fecha.Year, Fecha.Month, Fecha.Day, Fecha.Hour, Fecha.Minute, Fecha.Second, Fecha.Millisecond)
             tick0 = fechaXDate
             ' Creamos una señal Cuadrada
-            If valor2 = 0 Then valorPulsador4 = 13
-            If valor2 = 1 Then valorPulsador4 = 12
-            Data16.Add(tick0, valorPulsador4)
-            Data16.Add(tick1, tick2)
-            contador += 1
+            If valor = 0 Then valorPulsador4 = 13
+            If valor = 1 Then valorPulsador4 = 12
+            puntosP4.Add(tick0, valorPulsador4)
+            puntosP4.Add(tick1, tick2)
         Next NumFila
 
         'Creamos la Curva
-        Curve = myPane.AddCurve("Pulsador4", Data16, Variables.ColorLine5Grafic, SymbolType.Diamond)
+        Curve = myPane.AddCurve("Pulsador4", puntosP4, Variables.ColorLine5Grafic, SymbolType.Diamond)
         'Le damos formato a la Curva
         Curve.Line.IsVisible = True
         Curve.Symbol.Fill = New Fill(Color.White)
@@ -323,8 +296,7 @@ Partial Public Class Principal
             FechaString = Filas(NumFila).Item(0).ToString
             FechaString = FechaString.Replace(",", ".")
             Fecha = Convert.ToDateTime(FechaString)
-            valor1 = CInt(Filas(NumFila).Item(1))
-            valor2 = CInt(Filas(NumFila).Item(2))
+            valor = CInt(Filas(NumFila).Item(2))
 
 
             fechaXDate = New XDate(Fecha.Year, Fecha.Month, Fecha.Day, Fecha.Hour, Fecha.Minute, Fecha.Second, Fecha.Millisecond)
@@ -335,18 +307,17 @@ Partial Public Class Principal
 
 
             ' Creamos una señal Cuadrada
-            If valor2 = 0 Then valorByPass = 16
-            If valor2 = 1 Then valorByPass = 15
+            If valor = 0 Then valorByPass = 16
+            If valor = 1 Then valorByPass = 15
             ' DatoAuxiliar plays the role tick2 has in the other loops: the level held after the
             ' event, offset by 15.
-            DatoAuxiliar = valor2 + 15
-            Data19.Add(tick0, valorByPass)
-            Data19.Add(tick1, DatoAuxiliar)
-            contador += 1
+            DatoAuxiliar = valor + 15
+            puntosByPass.Add(tick0, valorByPass)
+            puntosByPass.Add(tick1, DatoAuxiliar)
         Next NumFila
 
         'Creamos la Curva
-        Curve = myPane.AddCurve("ByPass", Data19, Variables.ColorLine6Grafic, SymbolType.Diamond)
+        Curve = myPane.AddCurve("ByPass", puntosByPass, Variables.ColorLine6Grafic, SymbolType.Diamond)
         'Le damos formato a la Curva
         Curve.Line.IsVisible = True
         Curve.Symbol.Fill = New Fill(Color.Blue)
@@ -471,15 +442,11 @@ Partial Public Class Principal
         zgc.IsEnableHZoom = True
         zgc.IsEnableVZoom = False
 
-        Dim Data As PointPairList = New PointPairList()
-
-        Dim Curve As PieItem
-
         Dim myFilter As String
         Dim Filas() As DataRow
         Dim NumFila As Integer
-        Dim valor1 As Integer
-        Dim valor2 As Integer
+        Dim entrada As Integer
+        Dim valor As Integer
 
         'Variable Cuenta numero Pulsador
         Dim pulsador1 As Integer
@@ -508,32 +475,30 @@ Partial Public Class Principal
             'Column 0 = Fecha
             'Column 1 = Dato
             'Column 2 = Input
-            valor1 = CInt(Filas(NumFila).Item(1))
-            valor2 = CInt(Filas(NumFila).Item(2))
+            entrada = CInt(Filas(NumFila).Item(1))
+            valor = CInt(Filas(NumFila).Item(2))
 
             ' Only rows whose column 2 is 1 are counted. contador counts every such row, even one
-            ' whose valor1 is outside 1 to 5, so it can exceed the sum of the slices. With three
-            ' counted rows whose valor1 is 1, 1 and 2, the labels read "Pulsador 1 2/3" and
+            ' whose entrada is outside 1 to 5, so it can exceed the sum of the slices. With three
+            ' counted rows whose entrada is 1, 1 and 2, the labels read "Pulsador 1 2/3" and
             ' "Pulsador 2 1/3".
-            If valor2 = 1 Then
-                If valor1 = 1 Then pulsador1 += 1
-                If valor1 = 2 Then pulsador2 += 1
-                If valor1 = 3 Then pulsador3 += 1
-                If valor1 = 4 Then pulsador4 += 1
-                If valor1 = 5 Then pulsador5 += 1
+            If valor = 1 Then
+                If entrada = 1 Then pulsador1 += 1
+                If entrada = 2 Then pulsador2 += 1
+                If entrada = 3 Then pulsador3 += 1
+                If entrada = 4 Then pulsador4 += 1
+                If entrada = 5 Then pulsador5 += 1
                 contador += 1
             End If
 
 
         Next NumFila
         ' All five slices are added in this fixed order and colour, even when a count is zero.
-        Curve = myPane.AddPieSlice(pulsador1, Color.Green, 0, "Pulsador 1 " & pulsador1.ToString & "/" & contador.ToString)
-        Curve = myPane.AddPieSlice(pulsador2, Color.Yellow, 0, "Pulsador 2 " & pulsador2.ToString & "/" & contador.ToString)
-        Curve = myPane.AddPieSlice(pulsador3, Color.Red, 0, "Pulsador 3 " & pulsador3.ToString & "/" & contador.ToString)
-        Curve = myPane.AddPieSlice(pulsador4, Color.White, 0, "Pulsador 4 " & pulsador4.ToString & "/" & contador.ToString)
-        Curve = myPane.AddPieSlice(pulsador5, Color.Gray, 0, "Pulsador 5 " & pulsador5.ToString & "/" & contador.ToString)
-
-        Dim listaCurvas As CurveList = myPane.CurveList
+        myPane.AddPieSlice(pulsador1, Color.Green, 0, "Pulsador 1 " & pulsador1.ToString & "/" & contador.ToString)
+        myPane.AddPieSlice(pulsador2, Color.Yellow, 0, "Pulsador 2 " & pulsador2.ToString & "/" & contador.ToString)
+        myPane.AddPieSlice(pulsador3, Color.Red, 0, "Pulsador 3 " & pulsador3.ToString & "/" & contador.ToString)
+        myPane.AddPieSlice(pulsador4, Color.White, 0, "Pulsador 4 " & pulsador4.ToString & "/" & contador.ToString)
+        myPane.AddPieSlice(pulsador5, Color.Gray, 0, "Pulsador 5 " & pulsador5.ToString & "/" & contador.ToString)
 
 
         ' A pie uses no axes; hiding them also undoes the visible X and Y2 axes left by the line
@@ -561,7 +526,6 @@ Partial Public Class Principal
         Dim Fila As DataRow 'Fila para la tabla auxiliar que almacena los datos
         Dim StreamLector As StreamReader 'Objeto para mapear el archivo que contiene los datos
         Dim indice As Integer 'Repeticion
-        Dim booleano As Boolean = False 'Creamos la condicion
 
         'Borramos el Datatable para el nuevo archivo
         Variables.MiTabla.Clear()
@@ -707,7 +671,6 @@ Partial Public Class Principal
         Dim Fila As DataRow 'Fila para la tabla auxiliar que almacena los datos
         Dim StreamLector As StreamReader 'Objeto para mapear el archivo que contiene los datos
         Dim indice As Integer 'Repeticion
-        Dim booleano As Boolean = False 'Creamos la condicion
         ' InStrRev gives the 1-based position of the last backslash, which as a 0-based Substring
         ' start lands just past it. For a\b.txt it returns 2, and Substring(2) gives b.txt. With
         ' no backslash it returns 0 and the whole text is shown.

@@ -5,12 +5,9 @@ Partial Public Class Principal
 
     'Funcion que genera una tabla de canales a partir de un fichero de Ids
     Private Function ConstruirTablaIDs(ByVal RutaCompletaArchivo As String, ByVal Separador As Char) As DataTable
-        Dim miColumna As DataColumn
         Dim MiFilaTabla As DataRow
         Dim Columnas() As String
         Dim Archivo As StreamReader
-
-        Dim ExisteTabla As Boolean = False
 
         ' InStrRev gives the 1-based position of the last "\", which is the 0-based start of the
         ' file name. For example, "C:\a\ids.csv" gives 5, and Substring(5) is "ids.csv". With no
@@ -93,10 +90,7 @@ Partial Public Class Principal
     Private Sub ExportDatasetToCsv(ByVal RutaCompletaArchivo As String, ByVal Separador As Char, ByVal dt As DataGridView)
 
         Dim primeravuelta As Boolean = True
-        Dim variirfila As Boolean = True
-        Dim fila As DataGridViewRow
-        Dim campos() As Object
-        Dim valor As Object
+        Dim esPrimeraFila As Boolean = True
         Dim i As Integer
 
         Dim Archivo As New StreamWriter(RutaCompletaArchivo)
@@ -125,7 +119,7 @@ Partial Public Class Principal
                 Next
                 ' The column-name line is written once, just before the first data row. It lists
                 ' only the first four columns, so the grid needs at least four.
-                If variirfila Then
+                If esPrimeraFila Then
                     Archivo.WriteLine(dt.Columns.Item(0).Name & Separador & dt.Columns.Item(1).Name & Separador & dt.Columns.Item(2).Name & Separador & dt.Columns.Item(3).Name)
 
                 End If
@@ -133,7 +127,7 @@ Partial Public Class Principal
                 Archivo.WriteLine(RegistroACopiar)
                 RegistroACopiar = ""
                 ' The flag is cleared so the column-name line appears only once.
-                variirfila = False
+                esPrimeraFila = False
             Next
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -148,9 +142,6 @@ Partial Public Class Principal
     Private Sub ExportDatasetToCsvSinCabecera(ByVal RutaCompletaArchivo As String, ByVal Separador As Char, ByVal dt As DataGridView)
 
         Dim primeravuelta As Boolean = True
-        Dim fila As DataGridViewRow
-        Dim campos() As Object
-        Dim valor As Object
         Dim i As Integer
 
         Dim Archivo As New StreamWriter(RutaCompletaArchivo)
@@ -177,7 +168,6 @@ Partial Public Class Principal
     'funcion que genera fila de datatable llamada por la funcion pedirdatos
     Private Function AddFilaTabla(MiTablaTemp As DataTable, Day As Integer, Month As Integer, Year As Integer, Hour As Integer, Minute As Integer, Second As Integer, mSecond As Integer, Input As Integer, Valor As Integer)
         Dim MiFila As DataRow
-        Dim ExisteTabla As Boolean = False
         Dim miStrCodigo As String
         Dim miStrEvento As String
         Dim MiStrFecha As String

@@ -26,7 +26,7 @@ Partial Public Class Principal
         ' byte 3. A frame that fails these checks is dropped without notice, but Timer2 has
         ' already been enabled above.
         If (mBuffer(0) = &H55 And mBuffer(3) = &H81 And mBuffer(2) = longitud) Then
-            Dim Par2 As Byte, Par9 As Byte, Par7 As Byte, Par14 As Byte, Par11 As Byte, Par5 As Byte, Par3 As Byte, Par1 As Byte, Par12 As Byte
+            Dim dia As Byte, mes As Byte, hora As Byte, decimas As Byte, segundo As Byte, minuto As Byte, entrada As Byte, valor As Byte, ano As Byte
             RxBuffer = mBuffer
             ' Everything in the frame except 10 bytes is counted as record data.
             CntRxBuffer = CntRxBuffer + longitud - 10
@@ -39,27 +39,27 @@ Partial Public Class Principal
             ' its end.
             For cnt1 = 0 To 40
                 ' The record fields are packed across byte boundaries. For example, with bytes 8
-                ' and 9 equal to &H1A and &HC5: Par2 = 26\8 = 3, Par9 = (26 And 7)*2 + 197\128 =
-                ' 5, and Par12 = 197 And 127 = 69.
-                Par2 = (mBuffer((cnt1 * 6) + 8) \ &H8)
+                ' and 9 equal to &H1A and &HC5: dia = 26\8 = 3, mes = (26 And 7)*2 + 197\128 =
+                ' 5, and ano = 197 And 127 = 69.
+                dia = (mBuffer((cnt1 * 6) + 8) \ &H8)
                 ' This field takes the low 3 bits of byte 8 and the top bit of byte 9, giving a
                 ' range of 0..15.
-                Par9 = (((mBuffer((cnt1 * 6) + 8) And 7) * 2) + (mBuffer((cnt1 * 6) + 9) \ &H80))
-                Par12 = (mBuffer((cnt1 * 6) + 9) And &H7F)
-                Par7 = mBuffer((cnt1 * 6) + 10) \ &H8
+                mes = (((mBuffer((cnt1 * 6) + 8) And 7) * 2) + (mBuffer((cnt1 * 6) + 9) \ &H80))
+                ano = (mBuffer((cnt1 * 6) + 9) And &H7F)
+                hora = mBuffer((cnt1 * 6) + 10) \ &H8
                 ' This field takes the low 3 bits of byte 10 and the top 3 bits of byte 11, giving
                 ' a range of 0..63.
-                Par5 = (((mBuffer((cnt1 * 6) + 10) And 7) * &H8) + (mBuffer((cnt1 * 6) + 11) \ &H20))
+                minuto = (((mBuffer((cnt1 * 6) + 10) And 7) * &H8) + (mBuffer((cnt1 * 6) + 11) \ &H20))
                 ' This field takes the low 5 bits of byte 11 and the top bit of byte 12, giving a
                 ' range of 0..63.
-                Par11 = (((mBuffer((cnt1 * 6) + 11) And 31) * 2) + (mBuffer((cnt1 * 6) + 12) \ &H80))
+                segundo = (((mBuffer((cnt1 * 6) + 11) And 31) * 2) + (mBuffer((cnt1 * 6) + 12) \ &H80))
                 ' Bits 3..6 of byte 12 give a range of 0..15. Bit 7 of byte 12 already went into
-                ' Par11, and bits 0..2 go into Par3.
-                Par14 = (mBuffer((cnt1 * 6) + 12) And &H78) \ &H8
-                Par3 = mBuffer((cnt1 * 6) + 12) And 7
+                ' segundo, and bits 0..2 go into entrada.
+                decimas = (mBuffer((cnt1 * 6) + 12) And &H78) \ &H8
+                entrada = mBuffer((cnt1 * 6) + 12) And 7
                 ' Only bit 4 of the sixth byte is read. Its other bits are ignored.
-                Par1 = (mBuffer((cnt1 * 6) + 13) And &H10) \ &H10
-                AddFilaTabla(MiTablaTemp, Par2, Par9, Par12, Par7, Par5, Par11, Par14, Par3, Par1)
+                valor = (mBuffer((cnt1 * 6) + 13) And &H10) \ &H10
+                AddFilaTabla(MiTablaTemp, dia, mes, ano, hora, minuto, segundo, decimas, entrada, valor)
             Next
             PaqueteActual = PaqueteRecivido + 1
             ' The progress bar is sized only when packet 0 arrives, so a download that starts from
