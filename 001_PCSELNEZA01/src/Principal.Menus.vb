@@ -498,7 +498,7 @@ Partial Public Class Principal
 
 
 
-    Private Sub Panel1_Click(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Panel1_Paint(ByVal sender As System.Object, ByVal e As System.Windows.Forms.PaintEventArgs)
 
     End Sub
 

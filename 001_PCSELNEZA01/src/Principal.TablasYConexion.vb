@@ -41,7 +41,7 @@ Partial Public Class Principal
 
             ' Duplicate names within the header line also throw here.
             For nPos = 0 To Linea.Length - 1
-                MiTabla.Columns.Add(New DataColumn(Linea(nPos).ToString()))
+                MiTabla.Columns.Add(New DataColumn(Linea(nPos)))
             Next
 
             'a partir de la quinta línea se vuelcan los datos
@@ -54,7 +54,7 @@ Partial Public Class Principal
                 ' A data line with more fields than the header raises an exception. Loading stops
                 ' there and the rows read so far are kept.
                 For nPos = 0 To Linea.Length - 1
-                    Fila.Item(nPos) = Linea(nPos).ToString()
+                    Fila.Item(nPos) = Linea(nPos)
                 Next
                 ' Añadir la fila a la tabla
                 MiTabla.Rows.Add(Fila)
@@ -236,7 +236,7 @@ Partial Public Class Principal
                 ' Columns of MiTablaCodigos are not rebuilt here. They must already exist in
                 ' enough number for the widest line.
                 For nPos = 0 To Linea.Length - 1
-                    Fila.Item(nPos) = Linea(nPos).ToString()
+                    Fila.Item(nPos) = Linea(nPos)
                 Next
                 ' Añadir la fila a la tabla
                 MiTablaCodigos.Rows.Add(Fila)
@@ -277,7 +277,7 @@ Partial Public Class Principal
                 Fila = MiTablaIDs.NewRow
                 ' Same rule as the codes table: MiTablaIDs must already have enough columns.
                 For nPos = 0 To Linea.Length - 1
-                    Fila.Item(nPos) = Linea(nPos).ToString()
+                    Fila.Item(nPos) = Linea(nPos)
                 Next
                 ' Añadir la fila a la tabla
                 MiTablaIDs.Rows.Add(Fila)
@@ -573,14 +573,14 @@ Partial Public Class Principal
     ''' <summary>
     ''' Bound to btGenerarGraficoLn2; plots MiTabla2.
     ''' </summary>
-    Private Sub btGenerarGrafico_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btGenerarGraficoLn2.Click
+    Private Sub btGenerarGraficoLn2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btGenerarGraficoLn2.Click
         CreateGraphLine(Grafico, MiTabla2, 0)
     End Sub
 
     ''' <summary>
     ''' Bound to btGenerarGraficoLn; plots MiTablaTemp.
     ''' </summary>
-    Private Sub btGenerarGrafico2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btGenerarGraficoLn.Click
+    Private Sub btGenerarGraficoLn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btGenerarGraficoLn.Click
         CreateGraphLine(Grafico, MiTablaTemp, 0)
     End Sub
 

@@ -82,7 +82,7 @@ Partial Public Class Principal
                 Variables.CntRxBuffer = Variables.CntRxBuffer + longitud - 10
 
                 'Recogemos los paquetes que nos envian
-                Variables.PaquetesTotales = CInt(buffer(4) * 256 + buffer(5))
+                Variables.PaquetesTotales = buffer(4) * 256 + buffer(5)
                 ' Both counts are big-endian 16-bit values; bytes 0x01 0x2C give 300. Packets are
                 ' numbered from 0, and the download ends when the received number reaches
                 ' PaquetesTotales, so a full download is PaquetesTotales + 1 frames.
@@ -291,15 +291,15 @@ Partial Public Class Principal
 
             ElseIf EsTrama(buffer, longitud, &H8F, 5) Then      'Los datos recibidos corresponden a un Get.....()
 
-                al1 = buffer(4).ToString
-                al2 = buffer(5).ToString
+                al1 = buffer(4)
+                al2 = buffer(5)
 
                 SetAlarmas(al1, al2)
 
             ElseIf EsTrama(buffer, longitud, &H90, 5) Then      'Los datos recibidos corresponden a un Get.....()
 
-                al1 = buffer(4).ToString
-                al2 = buffer(5).ToString
+                al1 = buffer(4)
+                al2 = buffer(5)
 
                 SetAlarmas(al1, al2)
 

@@ -546,7 +546,7 @@ Partial Public Class Principal
             For indice = 0 To campos.Length - 1
                 ' Columns get no explicit type, so every cell holds text; conversion to dates and
                 ' numbers happens where the values are used.
-                Variables.MiTabla.Columns.Add(New DataColumn(campos(indice).ToString))
+                Variables.MiTabla.Columns.Add(New DataColumn(campos(indice)))
             Next indice
 
             'Creamos el resto de filas de la tabla a partir de las siguientes filas del archivo
@@ -557,7 +557,7 @@ Partial Public Class Principal
                 ' keeping the rows already added. A line with fewer fields leaves the remaining
                 ' cells as DBNull.
                 For indice = 0 To campos.Length - 1  'Creamos los campos de la tabla
-                    Fila(indice) = campos(indice).ToString 'Pasamos los datos a la tabla
+                    Fila(indice) = campos(indice) 'Pasamos los datos a la tabla
                 Next indice
                 Variables.MiTabla.Rows.Add(Fila) 'Añadimos la fila a la tabla
             Loop
@@ -693,7 +693,7 @@ Partial Public Class Principal
                 campos = StreamLector.ReadLine.Split(Separador) 'Tomamos cada fila del archivo
                 Fila = Variables.MiTablaCodigos.NewRow 'Creamos un objeto de tipo DataRow con las estrucutra definida en la tabla
                 For indice = 0 To campos.Length - 1  'Creamos los campos de la tabla
-                    Fila(indice) = campos(indice).ToString 'Pasamos los datos a la tabla
+                    Fila(indice) = campos(indice) 'Pasamos los datos a la tabla
                 Next indice
                 Variables.MiTablaCodigos.Rows.Add(Fila) 'Añadimos la fila a la tabla
             Loop

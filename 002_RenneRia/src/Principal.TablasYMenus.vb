@@ -31,7 +31,7 @@ Partial Public Class Principal
                 ' A line with more fields than MiTablaIDs has columns throws. The message is
                 ' shown, and the rows already added stay in the table.
                 For i = 0 To Columnas.Length - 1
-                    MiFilaTabla(i) = Columnas(i).ToString
+                    MiFilaTabla(i) = Columnas(i)
                 Next
                 MiTablaIDs.Rows.Add(MiFilaTabla)
             Loop

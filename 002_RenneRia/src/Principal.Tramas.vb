@@ -189,14 +189,14 @@ Partial Public Class Principal
         ElseIf (mBuffer(0) = &H55 And mBuffer(3) = &H8F And mBuffer(2) = longitud) Then
             Dim al1 As Byte
             Dim al2 As Byte
-            al1 = mBuffer(4).ToString
-            al2 = mBuffer(5).ToString
+            al1 = mBuffer(4)
+            al2 = mBuffer(5)
             SetAlarmas(al1, al2)
         ElseIf (mBuffer(0) = &H55 And mBuffer(3) = &H90 And mBuffer(2) = longitud) Then
             Dim al1 As Byte
             Dim al2 As Byte
-            al1 = mBuffer(4).ToString
-            al2 = mBuffer(5).ToString
+            al1 = mBuffer(4)
+            al2 = mBuffer(5)
             SetAlarmas(al1, al2)
         ElseIf (mBuffer(0) = &H55 And mBuffer(3) = &H91 And mBuffer(2) = longitud) Then
         End If
