@@ -500,7 +500,8 @@ Partial Public Class Principal
             caso = dataRow(recorrer)(3)
             If estado = 1 Then
                 ' caso 0 counts toward the grey "Apagado" slice, 1 toward green, 2 yellow, 3 red
-                ' and 4 white. Every press increments NumTotalEventos, including caso values outside 0 to 4.
+                ' and 4 white. Every press increments NumTotalEventos, including caso values
+                ' outside 0 to 4.
                 If caso = 0 Then
                     ApagadoNum = ApagadoNum + 1
                 End If
@@ -519,8 +520,8 @@ Partial Public Class Principal
                 NumTotalEventos = NumTotalEventos + 1
             End If
         Next recorrer
-        ' Every label shows its count over NumTotalEventos, for example "Pulsador Rojo 3/12". Slices are added
-        ' even when their count is 0, and with no presses every label reads "0/0".
+        ' Every label shows its count over NumTotalEventos, for example "Pulsador Rojo 3/12".
+        ' Slices are added even when their count is 0, and with no presses every label reads "0/0".
         myPane.AddPieSlice(VerdeNum, Color.Green, 0, "Pulsador Verde " + VerdeNum.ToString + "/" + NumTotalEventos.ToString)
         myPane.AddPieSlice(AmarilloNum, Color.Yellow, 0, "Pulsador Amarillo " + AmarilloNum.ToString + "/" + NumTotalEventos.ToString)
         myPane.AddPieSlice(RojoNum, Color.Red, 0, "Pulsador Rojo " + RojoNum.ToString + "/" + NumTotalEventos.ToString)

@@ -26,7 +26,7 @@ Partial Public Class Principal
         ' byte 3. A frame that fails these checks is dropped without notice, but Timer2 has
         ' already been enabled above.
         If (mBuffer(0) = &H55 And mBuffer(3) = &H81 And mBuffer(2) = longitud) Then
-            Dim dia As Byte, mes As Byte, hora As Byte, decimas As Byte, segundo As Byte, minuto As Byte, entrada As Byte, valor As Byte, ano As Byte
+            Dim dia As Byte, mes As Byte, ano As Byte, hora As Byte, minuto As Byte, segundo As Byte, decimas As Byte, entrada As Byte, valor As Byte
             RxBuffer = mBuffer
             ' Everything in the frame except 10 bytes is counted as record data.
             CntRxBuffer = CntRxBuffer + longitud - 10
