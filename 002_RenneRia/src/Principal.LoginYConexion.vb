@@ -452,9 +452,13 @@ Partial Public Class Principal
 
         'Y en vez de poner yo toda la tabla, la borro y la vuelvo a construir
 
+        ' The grid is unbound while MiTablaCodigos is cleared and rebuilt, and bound again after, as in
+        ' AbrirArchivoMenu_Click: with Mono, a grid left bound to the cleared table misses the last row.
+        DataGridViewCodigosEventos.DataSource = Nothing
         MiTablaCodigos.Clear()
-        ' The grid is bound to MiTablaCodigos, so it shows the rebuilt rows without being rebound.
         ConstruirTablaCodigos(ficheroCodigos, ChrW(59))
+        DataGridViewCodigosEventos.DataSource = MiTablaCodigos
+        DataGridViewCodigosEventos.AutoResizeColumns()
 
     End Sub
 
@@ -475,8 +479,11 @@ Partial Public Class Principal
 
         'Y en vez de poner yo toda la tabla, la borro y la vuelvo a construir
 
+        DataGridViewIdRegDat.DataSource = Nothing
         MiTablaIDs.Clear()
         ConstruirTablaIDs(ficheroIDs, ChrW(45))
+        DataGridViewIdRegDat.DataSource = MiTablaIDs
+        DataGridViewIdRegDat.AutoResizeColumns()
 
         'borramos los ComboBox de NumeroSerie y lo rellenamos de nuevo con los valores que hemos leido en el fichero
 

@@ -80,6 +80,9 @@ Public Class ArchivoTests
                         Prog.P.CodigosIdMenu.PerformClick()
                         Variables.MiTablaIDs.Rows(2)(0) = "1009"
                         Prog.P.btModTablaId.PerformClick()
+                        ' Cada grid enseña todas las filas de su fichero, que el siguiente Guardar vuelve a escribir
+                        Assert.Equal(File.ReadAllLines(codigos).Length, Prog.P.DataGridViewCodigosEventos.Rows.Cast(Of DataGridViewRow)().Count(Function(f) Not f.IsNewRow))
+                        Assert.Equal(File.ReadAllLines(ids).Length, Prog.P.DataGridViewIdRegDat.Rows.Cast(Of DataGridViewRow)().Count(Function(f) Not f.IsNewRow))
                         ' La tabla y la lista de series se vuelven a leer del fichero
                         Assert.Equal("Entrada 1 encendida", Variables.MiTablaCodigos.Rows(0)(1))
                         Assert.Equal({"1001", "1002", "1009"}, Prog.P.ComboBoxSerie.Items.Cast(Of String)().ToArray())
